@@ -94,6 +94,7 @@ Public Class Form1
                 button = MsgBox("テーブル(kaikeinendo)が開けませんでした初めてkaikei3を起動しましたか？", MsgBoxStyle.YesNo)
                 If button = DialogResult.Yes Then
                     Form2.ShowDialog()
+                    If ds0.Tables.Contains("kaikeinendo") Then ds0.Tables("kaikeinendo").Clear()
                     If Not FillTable(ds0, "kaikeinendo", conStr) Then
                         MsgBox("再びテーブル(kaikeinedo)開けませんでした")
                         ds0.Dispose()
