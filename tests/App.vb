@@ -1,6 +1,5 @@
 Imports System.Reflection
 Imports System.Threading
-Imports System.Windows.Forms
 Imports MySql.Data.MySqlClient
 
 ''' <summary>
@@ -12,12 +11,13 @@ Public Module App
     Public Const Year As String = "Database=FY2014;User ID=kaikei3;Password=kaikei3;Data Source=localhost"
     Private ReadOnly Limit As TimeSpan = TimeSpan.FromSeconds(30)
     Private uiThread As Thread
+    Private mainForm As Form1
 
     ''' <summary>Drops the program's databases and loads the shipped schema, as on a new machine.</summary>
     Public Sub ResetDatabase()
-        Dim schema = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "kaikei3.sql")
+        Dim schema = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "kaikei3.sql"))
         Dim p = Process.Start(New ProcessStartInfo("mysql", "-uroot") With {.UseShellExecute = False, .RedirectStandardInput = True})
-        p.StandardInput.WriteLine("DROP DATABASE IF EXISTS kaikei3; DROP DATABASE IF EXISTS FY2014; source " & IO.Path.GetFullPath(schema) & ";")
+        p.StandardInput.WriteLine("DROP DATABASE IF EXISTS kaikei3; DROP DATABASE IF EXISTS FY2014; DROP DATABASE IF EXISTS FY2015; source " & schema & ";")
         p.StandardInput.Close()
         p.WaitForExit()
         If p.ExitCode <> 0 Then Throw New InvalidOperationException("mysql failed")
@@ -26,17 +26,37 @@ Public Module App
     ''' <summary>Calls the exe's entry point on a new UI thread.</summary>
     Public Sub Start()
         Dim entry = GetType(Form1).Assembly.EntryPoint
+        mainForm = Nothing
         uiThread = New Thread(Sub() entry.Invoke(Nothing, New Object() {New String() {}}))
         uiThread.SetApartmentState(ApartmentState.STA)
         uiThread.IsBackground = True
         uiThread.Start()
     End Sub
 
-    ''' <summary>Closes every window of the program and waits for its thread to end.</summary>
+    ''' <summary>True once the program's thread has ended.</summary>
+    Public Function Ended() As Boolean
+        Return uiThread.Join(Limit)
+    End Function
+
+    ''' <summary>Closes every window of the program, again until its thread has ended.</summary>
     Public Sub Quit()
-        Dim main = OpenForms.OfType(Of Form1).FirstOrDefault()
-        If main IsNot Nothing Then main.BeginInvoke(New Action(AddressOf Application.Exit))
-        If uiThread IsNot Nothing AndAlso Not uiThread.Join(Limit) Then Throw New TimeoutException("program did not end")
+        Dim until = Date.Now + Limit
+        While Not uiThread.Join(500)
+            If Date.Now > until Then Throw New TimeoutException("the program did not end")
+            Dim shown = OpenForms().Where(Function(f) f.IsHandleCreated AndAlso f.InvokeRequired)
+            Dim target = If(shown.OfType(Of Form1).FirstOrDefault(), shown.FirstOrDefault())
+            If target IsNot Nothing Then
+                target.BeginInvoke(New Action(AddressOf Application.Exit))
+            Else
+                ' No window is left to take the message, as when Form1 closed itself in its Load.
+                uiThread.Abort()
+            End If
+        End While
+    End Sub
+
+    Public Sub Restart()
+        Quit()
+        Start()
     End Sub
 
     Private Function OpenForms() As Form()
@@ -49,12 +69,15 @@ Public Module App
         Return New Form() {}
     End Function
 
-    ''' <summary>Waits until a shown form matches the condition.</summary>
+    ''' <summary>
+    ''' Waits until a form is shown and matches the condition. InvokeRequired is set only once the
+    ''' form's handle is made and its Load has run; until then Invoke would run on this thread.
+    ''' </summary>
     Public Function WaitFor(Of T As Form)(Optional ByVal condition As Func(Of T, Boolean) = Nothing) As T
         Dim until = Date.Now + Limit
         Do
             For Each f In OpenForms().OfType(Of T)()
-                If f.IsHandleCreated AndAlso f.Visible AndAlso (condition Is Nothing OrElse condition(f)) Then Return f
+                If f.InvokeRequired AndAlso f.Visible AndAlso (condition Is Nothing OrElse condition(f)) Then Return f
             Next
             Thread.Sleep(50)
         Loop While Date.Now < until
@@ -64,22 +87,30 @@ Public Module App
     ''' <summary>The main window, once Form1_Load has set the fiscal year.</summary>
     Public ReadOnly Property Main As Form1
         Get
-            Return WaitFor(Of Form1)(Function(f) f.nendo > 0)
+            If mainForm Is Nothing Then mainForm = WaitFor(Of Form1)(Function(f) f.nendo > 0)
+            Return mainForm
         End Get
     End Property
 
     ''' <summary>Runs the action on the UI thread and returns at once, for actions that open dialogs.</summary>
-    Public Function Post(ByVal action As Action, Optional ByVal form As Form = Nothing) As IAsyncResult
-        Return If(form, Main).BeginInvoke(action)
-    End Function
+    Public Sub Post(ByVal action As Action, Optional ByVal form As Form = Nothing)
+        Using ExecutionContext.SuppressFlow()
+            Call If(form, Main).BeginInvoke(action)
+        End Using
+    End Sub
 
     ''' <summary>Runs the function on the UI thread and returns its result.</summary>
     Public Function OnUi(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(Main.Invoke(f), T)
+        Using ExecutionContext.SuppressFlow()
+            Return CType(Main.Invoke(f), T)
+        End Using
     End Function
 
     Public Sub OnUi(ByVal action As Action)
-        Main.Invoke(action)
+        OnUi(Function()
+                 action()
+                 Return 0
+             End Function)
     End Sub
 
     ''' <summary>Waits for a message box, presses the button with that text and returns the message.</summary>
@@ -105,14 +136,53 @@ Public Module App
 
     Private Sub WaitGone(ByVal f As Form)
         Dim until = Date.Now + Limit
-        While OpenForms().Contains(f) AndAlso f.Visible
-            If Date.Now > until Then Throw New TimeoutException("dialog stayed open")
+        While f.Visible AndAlso OpenForms().Contains(f)
+            If Date.Now > until Then Throw New TimeoutException("the dialog stayed open")
             Thread.Sleep(20)
         End While
     End Sub
+
+    ''' <summary>
+    ''' Fills Form2 (shown at the first start or from the menu) and returns its answer; after
+    ''' the one that reports the new database, Form2 closes itself.
+    ''' </summary>
+    Public Function CreateYear(ByVal nendo As String, ByVal nameDB As String) As String
+        Dim f2 = WaitFor(Of Form2)()
+        Post(Sub()
+                 f2.TbNendo.Text = nendo
+                 f2.TbNameDB.Text = nameDB
+                 f2.Button1.PerformClick()
+             End Sub, f2)
+        Dim text = Answer()
+        If text.StartsWith("データベース(") Then WaitGone(f2)
+        Return text
+    End Function
 
     ''' <summary>Reads a query's result from the database, apart from the program.</summary>
     Public Function Query(ByVal conStr As String, ByVal sql As String) As DataTable
         Return MySqlHelper.ExecuteDataset(conStr, sql).Tables(0)
     End Function
+
+    Public Sub Execute(ByVal conStr As String, ByVal sql As String)
+        MySqlHelper.ExecuteNonQuery(conStr, sql)
+    End Sub
 End Module
+
+''' <summary>
+''' A test that starts from a new common database and a fiscal year 2014 (database FY2014), made
+''' through the first start's question and Form2, with the main window open.
+''' </summary>
+Public MustInherit Class ProgramTest
+    Implements IDisposable
+
+    Protected Sub New()
+        ResetDatabase()
+        Start()
+        Answer("Yes")
+        CreateYear("2014", "FY2014")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Quit()
+    End Sub
+End Class

@@ -1,20 +1,41 @@
 Imports Xunit
 
 Public Class StartTests
-    <Fact>
-    Public Sub FirstStartCreatesYearAndShowsIt()
+    Implements IDisposable
+
+    Public Sub New()
         ResetDatabase()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Quit()
+    End Sub
+
+    <Fact>
+    Public Sub FirstStartMakesTheYearThenLaterStartsShowItsBalance()
         Start()
         Assert.Contains("kaikeinendo", Answer("Yes"))
-        Dim f2 = WaitFor(Of Form2)()
-        Post(Sub()
-                 f2.TbNendo.Text = "2014"
-                 f2.TbNameDB.Text = "FY2014"
-                 f2.Button1.PerformClick()
-             End Sub, f2)
-        Assert.Contains("FY2014", Answer())
-        Assert.Equal("2014年度", OnUi(Function() Main.LbNendo.Text))
-        Assert.Equal("\0", OnUi(Function() Main.lblZandaka.Text))
-        Quit()
+        Assert.Equal("データベース(FY2015)を作成し空のテーブルを作成しました", CreateYear("2015", "FY2015"))
+        Assert.Equal({"2015年度", "\0"}, OnUi(Function() {Main.LbNendo.Text, Main.lblZandaka.Text}))
+        Assert.Equal(15, OnUi(Function() Main.ds0.Tables("kanjokamoku").Rows.Count))
+        Dim lastused = Query(Common, "select nendo, nameDB from lastused").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"2015", "FY2015"}, {lastused(0).ToString, lastused(1)})
+
+        Execute(Year.Replace("FY2014", "FY2015"), "insert into genkin1 (hizuke, code, syunyu, shisyutsu, zandaka, tekiyo) values " &
+                "('2015-01-05', '1301', 10000, null, 10000, 'a'), ('2015-01-06', '1401', null, 3000, 7000, 'b')")
+        Restart()
+        Assert.Equal({"2015年度", "\7,000"}, OnUi(Function() {Main.LbNendo.Text, Main.lblZandaka.Text}))
+    End Sub
+
+    <Fact>
+    Public Sub MissingIniIsReported()
+        Dim ini = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location), "kaikei3.ini")
+        IO.File.Move(ini, ini & ".away")
+        Try
+            Start()
+            Assert.Equal("INIファイル(kaikei3.ini)が見当たりません", Answer())
+        Finally
+            IO.File.Move(ini & ".away", ini)
+        End Try
     End Sub
 End Class

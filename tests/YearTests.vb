@@ -1,0 +1,50 @@
+Imports Xunit
+
+Public Class YearTests
+    Inherits ProgramTest
+
+    Private Function NewYearFromMenu(ByVal nendo As String, ByVal nameDB As String) As String
+        Post(Sub() Main.データベースDToolStripMenuItem.PerformClick())
+        Return CreateYear(nendo, nameDB)
+    End Function
+
+    Private Function OpenDialogYears() As String()
+        Post(Sub() Main.開くOToolStripMenuItem.PerformClick())
+        Dim f3 = WaitFor(Of Form3)()
+        Return f3.Invoke(Function() f3.ComboBox1.Items.Cast(Of String).ToArray())
+    End Function
+
+    <Fact>
+    Public Sub NewYearGetsItsDatabaseWithNineTables()
+        Assert.Equal("データベース(FY2015)を作成し空のテーブルを作成しました", NewYearFromMenu("2015", "FY2015"))
+        Assert.Equal(9L, Query(Common, "select count(*) from information_schema.tables where table_schema = 'FY2015'").Rows(0)(0))
+        Assert.Equal("2014,2015", String.Join(",", Query(Common, "select nendo from kaikeinendo order by nendo").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub BadOrExistingYearIsRefused()
+        Assert.Equal("入力内容が不適切です", NewYearFromMenu("2013", "FY2013"))
+        Assert.Equal("指定された会計年度のデータベースは既に存在します", CreateYear("2014", "FY2014b"))
+        Dim f2 = WaitFor(Of Form2)()
+        Post(Sub() f2.Button2.PerformClick(), f2)
+        Assert.Equal(1L, Query(Common, "select count(*) from kaikeinendo").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub OpenedYearBecomesCurrentAndLastUsed()
+        Assert.Equal({"2014  FY2014"}, OpenDialogYears())
+        Dim f3 = WaitFor(Of Form3)()
+        f3.Invoke(Sub() f3.Button2.PerformClick())
+        NewYearFromMenu("2015", "FY2015")
+        Assert.Equal({"2014  FY2014", "2015  FY2015"}, OpenDialogYears())
+        f3 = WaitFor(Of Form3)()
+        f3.Invoke(Sub()
+                      f3.ComboBox1.SelectedIndex = 1
+                      f3.Button1.PerformClick()
+                  End Sub)
+        Dim lastused = Query(Common, "select nendo, nameDB from lastused").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"2015", "FY2015"}, {lastused(0).ToString, lastused(1)})
+        Assert.Equal("2015年度", OnUi(Function() Main.LbNendo.Text))
+        Assert.Contains("Database=FY2015", OnUi(Function() Main.conFY))
+    End Sub
+End Class
