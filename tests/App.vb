@@ -134,9 +134,13 @@ Public Module App
         WaitGone(dialog)
     End Sub
 
-    Private Sub WaitGone(ByVal f As Form)
+    ''' <summary>
+    ''' Waits until the form's handle is gone: a modal form destroys it only once its loop has
+    ''' ended, so what is posted next runs in the loop beneath.
+    ''' </summary>
+    Public Sub WaitGone(ByVal f As Form)
         Dim until = Date.Now + Limit
-        While f.Visible AndAlso OpenForms().Contains(f)
+        While f.IsHandleCreated
             If Date.Now > until Then Throw New TimeoutException("the dialog stayed open")
             Thread.Sleep(20)
         End While
@@ -157,6 +161,40 @@ Public Module App
         If text.StartsWith("データベース(") Then WaitGone(f2)
         Return text
     End Function
+
+    Public ReadOnly ShiftJis As Text.Encoding = Text.Encoding.GetEncoding("shift_jis")
+
+    Private Function NewFile() As String
+        Return IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".csv")
+    End Function
+
+    ''' <summary>Writes the chosen book through ファイル → ファイルに出力 and returns the file's lines.</summary>
+    Public Function ExportBook(ByVal book As Func(Of FileOutForm, RadioButton)) As String()
+        Post(Sub() Main.ファイルに出力PToolStripMenuItem.PerformClick())
+        Dim f = WaitFor(Of FileOutForm)()
+        Dim file = NewFile()
+        Post(Sub()
+                 book(f).Checked = True
+                 f.Button1.PerformClick()
+             End Sub, f)
+        ChooseFile(file)
+        Answer()
+        WaitGone(f)
+        Return IO.File.ReadAllLines(file, ShiftJis)
+    End Function
+
+    ''' <summary>
+    ''' Writes the lines as a Shift-JIS file and imports it with a button of オプション →
+    ''' ファイルインポート; the form stays open for the messages that follow.
+    ''' </summary>
+    Public Sub Import(ByVal button As Func(Of FileInportForm, Button), ByVal ParamArray lines() As String)
+        Dim file = NewFile()
+        IO.File.WriteAllLines(file, lines, ShiftJis)
+        If Not OpenForms().OfType(Of FileInportForm).Any(Function(f) f.Visible) Then Post(Sub() Main.ファイルインポートIToolStripMenuItem.PerformClick())
+        Dim form = WaitFor(Of FileInportForm)()
+        Post(Sub() button(form).PerformClick(), form)
+        ChooseFile(file)
+    End Sub
 
     ''' <summary>Reads a query's result from the database, apart from the program.</summary>
     Public Function Query(ByVal conStr As String, ByVal sql As String) As DataTable

@@ -24,4 +24,50 @@ Public Class CashBookTests
         Assert.Equal("\1,000", OnUi(Function() Main.lblZandaka.Text))
         Assert.Equal({"1101", "\1,000", "1301", "元入れ"}, OnUi(Function() {Main.TbA0.Text, Main.TbC0.Text, Main.TbD0.Text, Main.TbRemarks.Text}))
     End Sub
+
+    Private Function Kicho(ByVal hizuke As String, ByVal code As String, ByVal syunyu As String, ByVal shisyutsu As String, ByVal tekiyo As String) As String
+        OnUi(Sub()
+                 Main.TextBox1.Text = hizuke
+                 Main.TextBox2.Text = code
+                 Main.TextBox4.Text = syunyu
+                 Main.TextBox5.Text = shisyutsu
+                 Main.TextBox6.Text = tekiyo
+             End Sub)
+        Post(Sub() Main.BtnGenkinKicho.PerformClick())
+        Return Answer()
+    End Function
+
+    <Fact>
+    Public Sub InvalidEntriesAreRefused()
+        Assert.Equal("日付が不正です", Kicho("2/30", "1301", "1000", "", "元入れ"))
+        Assert.Equal("勘定科目コードが選択されているタブと不一致です", Kicho("3/15", "2301", "1000", "", "元入れ"))
+        Assert.Equal("不正な勘定科目コードです", Kicho("3/15", "1399", "1000", "", "元入れ"))
+        Assert.Equal("収入と支出の両方に数値があります", Kicho("3/15", "1301", "1000", "500", "元入れ"))
+        Assert.Equal("収入と支出の両方がブランクです", Kicho("3/15", "1301", "", "", "元入れ"))
+        Assert.Equal("摘要欄が空白です", Kicho("3/15", "1301", "1000", "", ""))
+        Assert.Equal("正整数を入力してください", Kicho("3/15", "1301", "-5", "", "元入れ"))
+        Assert.Equal(0L, Query(Year, "select count(*) from genkin1").Rows(0)(0))
+        Assert.Equal("\0", OnUi(Function() Main.lblZandaka.Text))
+    End Sub
+
+    <Fact>
+    Public Sub UnwrittenEntryIsClearedOnlyAfterConfirmation()
+        OnUi(Sub() Main.TextBox6.Text = "書きかけ")
+        Post(Sub() Main.BtnGenkinClear.PerformClick())
+        Assert.Equal("まだ記帳されていませんが、本当にクリアしますか？", Answer("Cancel"))
+        Assert.Equal("書きかけ", OnUi(Function() Main.TextBox6.Text))
+        Post(Sub() Main.BtnGenkinClear.PerformClick())
+        Answer("OK")
+        Assert.Equal("", OnUi(Function() Main.TextBox6.Text))
+    End Sub
+
+    <Fact>
+    Public Sub BalanceFollowsTheDivisionTab()
+        Execute(Year, "insert into genkin2 (hizuke, code, syunyu, shisyutsu, zandaka, tekiyo) values " &
+                "('2014-01-05', '2301', 5000, null, 1, 'a'), ('2014-01-06', '2401', null, 1000, 1, 'b')")
+        OnUi(Sub() Main.TabControl1.SelectedIndex = 1)
+        Assert.Equal("\4,000", OnUi(Function() Main.lblZandaka.Text))
+        OnUi(Sub() Main.TabControl1.SelectedIndex = 0)
+        Assert.Equal("\0", OnUi(Function() Main.lblZandaka.Text))
+    End Sub
 End Class
