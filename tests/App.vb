@@ -100,17 +100,17 @@ Public Module App
     End Sub
 
     ''' <summary>Runs the function on the UI thread and returns its result.</summary>
-    Public Function OnUi(Of T)(ByVal f As Func(Of T)) As T
+    Public Function OnUi(Of T)(ByVal f As Func(Of T), Optional ByVal form As Form = Nothing) As T
         Using ExecutionContext.SuppressFlow()
-            Return CType(Main.Invoke(f), T)
+            Return CType(If(form, Main).Invoke(f), T)
         End Using
     End Function
 
-    Public Sub OnUi(ByVal action As Action)
+    Public Sub OnUi(ByVal action As Action, Optional ByVal form As Form = Nothing)
         OnUi(Function()
                  action()
                  Return 0
-             End Function)
+             End Function, form)
     End Sub
 
     ''' <summary>Waits for a message box, presses the button with that text and returns the message.</summary>
@@ -199,6 +199,11 @@ Public Module App
     ''' <summary>Reads a query's result from the database, apart from the program.</summary>
     Public Function Query(ByVal conStr As String, ByVal sql As String) As DataTable
         Return MySqlHelper.ExecuteDataset(conStr, sql).Tables(0)
+    End Function
+
+    ''' <summary>The query's rows, each as its values joined by commas.</summary>
+    Public Function Rows(ByVal conStr As String, ByVal sql As String) As String()
+        Return Query(conStr, sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)).ToArray()
     End Function
 
     Public Sub Execute(ByVal conStr As String, ByVal sql As String)

@@ -26,10 +26,6 @@ Public Class LedgerTests
         Return WaitFor(Of SeisanForm)()
     End Function
 
-    Private Function Rows(ByVal conStr As String, ByVal sql As String) As String()
-        Return Query(conStr, sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)).ToArray()
-    End Function
-
     Private Sub CloseYear()
         Dim f = Worksheet()
         App.Post(Sub() f.Button2.PerformClick(), f)
@@ -46,7 +42,7 @@ Public Class LedgerTests
     <Fact>
     Public Sub WorksheetTotalsTheAccountsAndNetProfit()
         Dim f = Worksheet()
-        Dim grid = f.Invoke(Function() f.Dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray())
+        Dim grid = OnUi(Function() f.Dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray(), f)
         Assert.Equal({"1101,現金,\12,000,,,,\12,000,", "1301,元入金,,\10,000,,,,\10,000", "1401,減価償却費,\3,000,,\3,000,,,", "1501,売上,,\5,000,,\5,000,,",
                       ",,\15,000,\15,000,,,,", ",純利益,,,\2,000,,,\2,000", ",,,,\5,000,\5,000,\12,000,\12,000"}, grid)
     End Sub

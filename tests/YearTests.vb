@@ -11,7 +11,7 @@ Public Class YearTests
     Private Function OpenDialogYears() As String()
         Post(Sub() Main.開くOToolStripMenuItem.PerformClick())
         Dim f3 = WaitFor(Of Form3)()
-        Return f3.Invoke(Function() f3.ComboBox1.Items.Cast(Of String).ToArray())
+        Return OnUi(Function() f3.ComboBox1.Items.Cast(Of String).ToArray(), f3)
     End Function
 
     <Fact>
@@ -34,14 +34,16 @@ Public Class YearTests
     Public Sub OpenedYearBecomesCurrentAndLastUsed()
         Assert.Equal({"2014  FY2014"}, OpenDialogYears())
         Dim f3 = WaitFor(Of Form3)()
-        f3.Invoke(Sub() f3.Button2.PerformClick())
+        Post(Sub() f3.Button2.PerformClick(), f3)
+        WaitGone(f3)
         NewYearFromMenu("2015", "FY2015")
         Assert.Equal({"2014  FY2014", "2015  FY2015"}, OpenDialogYears())
         f3 = WaitFor(Of Form3)()
-        f3.Invoke(Sub()
-                      f3.ComboBox1.SelectedIndex = 1
-                      f3.Button1.PerformClick()
-                  End Sub)
+        Post(Sub()
+                 f3.ComboBox1.SelectedIndex = 1
+                 f3.Button1.PerformClick()
+             End Sub, f3)
+        WaitGone(f3)
         Dim lastused = Query(Common, "select nendo, nameDB from lastused").Rows.Cast(Of DataRow).Single()
         Assert.Equal({"2015", "FY2015"}, {lastused(0).ToString, lastused(1)})
         Assert.Equal("2015年度", OnUi(Function() Main.LbNendo.Text))
