@@ -3,6 +3,7 @@ Imports Xunit
 Public Class CashBookTests
     Inherits ProgramTest
 
+    ' Job 4, cash book entry
     <Fact>
     Public Sub EntryIsRecordedWithTheRunningBalance()
         OnUi(Sub()
@@ -37,6 +38,7 @@ Public Class CashBookTests
         Return Answer()
     End Function
 
+    ' Job 4, cash book entry
     <Fact>
     Public Sub InvalidEntriesAreRefused()
         Assert.Equal("日付が不正です", Kicho("2/30", "1301", "1000", "", "元入れ"))
@@ -50,6 +52,7 @@ Public Class CashBookTests
         Assert.Equal("\0", OnUi(Function() Main.lblZandaka.Text))
     End Sub
 
+    ' Job 4, cash book entry
     <Fact>
     Public Sub UnwrittenEntryIsClearedOnlyAfterConfirmation()
         OnUi(Sub() Main.TextBox6.Text = "書きかけ")
@@ -61,6 +64,7 @@ Public Class CashBookTests
         Assert.Equal("", OnUi(Function() Main.TextBox6.Text))
     End Sub
 
+    ' Job 6, change division
     <Fact>
     Public Sub BalanceFollowsTheDivisionTab()
         Execute(Year, "insert into genkin2 (hizuke, code, syunyu, shisyutsu, zandaka, tekiyo) values " &

@@ -29,6 +29,7 @@ Public Class EditTests
         Return answer
     End Function
 
+    ' Job 16, edit cash book
     <Fact>
     Public Sub CashBookRowsAreDeletedAndSaved()
         OnUi(Sub() Main.現金出納帳ToolStripMenuItem.PerformClick())
@@ -37,6 +38,7 @@ Public Class EditTests
         Assert.Equal({"2014-01-05,1301,10000,,10000,訂正"}, Rows(Year, "select date_format(hizuke, '%Y-%m-%d'), code, syunyu, shisyutsu, zandaka, tekiyo from genkin1"))
     End Sub
 
+    ' Job 17, edit journal
     <Fact>
     Public Sub JournalRowsAreDeletedAndSaved()
         OnUi(Sub() Main.仕訳帳ToolStripMenuItem.PerformClick())
@@ -45,6 +47,7 @@ Public Class EditTests
         Assert.Equal({"2014-02-01,1101,10000,1301,10000,訂正"}, Rows(Year, "select date_format(yyyymmdd, '%Y-%m-%d'), DrCode, DrAmount, CrCode, CrAmount, remarks from shiwake1"))
     End Sub
 
+    ' Job 16 and 17, once closed
     <Fact>
     Public Sub EditingIsDisabledOnceTheYearIsClosed()
         Execute(Common, "update kaikeinendo set kessan1 = '2014-12-31'")

@@ -6,6 +6,7 @@ Public Class ImportTests
     Private Const CashBook As String = "select date_format(hizuke, '%Y-%m-%d'), code, syunyu, shisyutsu, zandaka, tekiyo from genkin1 order by id"
     Private Const Journal As String = "select date_format(yyyymmdd, '%Y-%m-%d'), DrCode, DrAmount, CrCode, CrAmount, remarks from shiwake1 order by id"
 
+    ' Job 13, import accounts
     <Fact>
     Public Sub AccountsAreReplacedFromTheCsv()
         Import(Function(f) f.Button1, "会計,勘定,科目,コード,科目名,税務,CD", "1,1,01,1101,現金,現金,GENKIN", "1,1,02,1102,普通預金,預金,YOKIN", "2,5,01,2501,売上,売上,URIAGE")
@@ -15,6 +16,7 @@ Public Class ImportTests
         Assert.Equal(3, OnUi(Function() Main.ds0.Tables("kanjokamoku").Rows.Count))
     End Sub
 
+    ' Job 14, import cash book (and 12, its export)
     <Fact>
     Public Sub CashBookIsReplacedFromItsExport()
         Execute(Year, "insert into genkin1 (hizuke, code, syunyu, shisyutsu, zandaka, tekiyo) values " &
@@ -29,6 +31,7 @@ Public Class ImportTests
         Assert.Equal(exported, Rows(Year, CashBook))
     End Sub
 
+    ' Job 15, import journal (and 12, its export)
     <Fact>
     Public Sub JournalIsReplacedFromItsExport()
         Execute(Year, "insert into shiwake1 (yyyymmdd, DrCode, DrAmount, CrCode, CrAmount, remarks) values " &
@@ -43,6 +46,7 @@ Public Class ImportTests
         Assert.Equal(exported, Rows(Year, Journal))
     End Sub
 
+    ' Job 14 and 15, the import checks
     <Fact>
     Public Sub FilesThatDoNotFitAreRefused()
         Import(Function(f) f.Button2, "2014/01/05,1301,元入金,10000,,10000")

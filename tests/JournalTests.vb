@@ -19,6 +19,7 @@ Public Class JournalTests
         Return Answer()
     End Function
 
+    ' Job 5, journal entry
     <Fact>
     Public Sub EntryIsRecordedWithTheSameAmountOnBothSides()
         Fill("4/1", "1401", "3000", "1101", "減価償却")
@@ -28,6 +29,7 @@ Public Class JournalTests
         Assert.Equal({"4/1", "", ""}, OnUi(Function() {Main.TbDate.Text, Main.TbA0.Text, Main.TbRemarks.Text}))
     End Sub
 
+    ' Job 5, journal entry
     <Fact>
     Public Sub InvalidEntriesAreRefused()
         Assert.Equal("日付が不正です", Kicho("13/1", "1401", "3000", "1101", "減価償却"))

@@ -32,6 +32,7 @@ Public Class LedgerTests
         Assert.StartsWith("決算処理を終了し、帳簿類を締め切りました。", Answer())
     End Sub
 
+    ' Job 7, post to ledger
     <Fact>
     Public Sub PostingWritesTwoLedgerRowsPerEntryEveryTime()
         Assert.Equal("仕訳帳から総勘定元帳へ転記が終了しました （3件）", Post())
@@ -39,6 +40,7 @@ Public Class LedgerTests
                      Rows(Year, "select kamoku, tekiyo, id, DrAmount, CrAmount from motocho1 order by serial"))
     End Sub
 
+    ' Job 8, worksheet
     <Fact>
     Public Sub WorksheetTotalsTheAccountsAndNetProfit()
         Dim f = Worksheet()
@@ -47,6 +49,7 @@ Public Class LedgerTests
                       ",,\15,000,\15,000,,,,", ",純利益,,,\2,000,,,\2,000", ",,,,\5,000,\5,000,\12,000,\12,000"}, grid)
     End Sub
 
+    ' Job 9, worksheet export
     <Fact>
     Public Sub WorksheetIsWrittenAsCsv()
         Dim f = Worksheet()
@@ -59,6 +62,7 @@ Public Class LedgerTests
                       ",15000,15000,,,,", "純利益,,,2000,,,2000", ",,,5000,5000,12000,12000"}, IO.File.ReadAllLines(file, ShiftJis))
     End Sub
 
+    ' Job 10, year-end closing
     <Fact>
     Public Sub ClosingPostsTheClosingEntriesAndRefusesLaterEntries()
         CloseYear()
@@ -79,6 +83,7 @@ Public Class LedgerTests
         Assert.Equal(0L, Query(Year, "select count(*) from genkin1").Rows(0)(0))
     End Sub
 
+    ' Job 11, cancel closing
     <Fact>
     Public Sub CancellingTheClosingDeletesItsEntries()
         CloseYear()
@@ -90,6 +95,7 @@ Public Class LedgerTests
         Assert.Equal("決算処理は未処理です", Answer())
     End Sub
 
+    ' Job 12, export a book
     <Fact>
     Public Sub LedgerIsExportedWithARunningBalancePerAccount()
         Dim lines = ExportBook(Function(f) f.RbMotocho)

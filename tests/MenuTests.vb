@@ -3,6 +3,7 @@ Imports Xunit
 Public Class MenuTests
     Inherits ProgramTest
 
+    ' Job 18, about, exit
     <Fact>
     Public Sub AboutShowsTheVersionAndExitEndsTheProgram()
         Post(Sub() Main.アバウトAToolStripMenuItem.PerformClick())

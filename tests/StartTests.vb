@@ -11,6 +11,7 @@ Public Class StartTests
         Quit()
     End Sub
 
+    ' Job 1, start (and 2, its first-start path)
     <Fact>
     Public Sub FirstStartMakesTheYearThenLaterStartsShowItsBalance()
         Start()
@@ -27,6 +28,7 @@ Public Class StartTests
         Assert.Equal({"2015年度", "\7,000"}, OnUi(Function() {Main.LbNendo.Text, Main.lblZandaka.Text}))
     End Sub
 
+    ' Job 1, start
     <Fact>
     Public Sub MissingIniIsReported()
         Dim ini = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location), "kaikei3.ini")

@@ -14,6 +14,7 @@ Public Class YearTests
         Return OnUi(Function() f3.ComboBox1.Items.Cast(Of String).ToArray(), f3)
     End Function
 
+    ' Job 2, new fiscal year
     <Fact>
     Public Sub NewYearGetsItsDatabaseWithNineTables()
         Assert.Equal("データベース(FY2015)を作成し空のテーブルを作成しました", NewYearFromMenu("2015", "FY2015"))
@@ -21,6 +22,7 @@ Public Class YearTests
         Assert.Equal("2014,2015", String.Join(",", Query(Common, "select nendo from kaikeinendo order by nendo").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
     End Sub
 
+    ' Job 2, new fiscal year
     <Fact>
     Public Sub BadOrExistingYearIsRefused()
         Assert.Equal("入力内容が不適切です", NewYearFromMenu("2013", "FY2013"))
@@ -30,6 +32,7 @@ Public Class YearTests
         Assert.Equal(1L, Query(Common, "select count(*) from kaikeinendo").Rows(0)(0))
     End Sub
 
+    ' Job 3, open a fiscal year
     <Fact>
     Public Sub OpenedYearBecomesCurrentAndLastUsed()
         Assert.Equal({"2014  FY2014"}, OpenDialogYears())
