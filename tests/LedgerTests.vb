@@ -107,4 +107,22 @@ Public Class LedgerTests
                       "1401,減価償却費,2014/04/01,1101,現金,3,3000,,借,3000", " ", " ", header,
                       "1501,売上,2014/03/01,1101,現金,2,,5000,貸,5000"}, lines)
     End Sub
+    ' Job 10, closing without 減価償却費
+    <Fact>
+    Public Sub ClosingWithoutDepreciationAsksFirst()
+        Execute(Year, "delete from motocho1 where kamoku = '1401' or tekiyo = '1401'")
+        Dim f = Worksheet()
+        App.Post(Sub() f.Button2.PerformClick(), f)
+        Assert.Equal("減価償却費が見当たりませんが、決算処理を続行しますか？", Answer("Cancel"))
+        Assert.Equal(0L, Query(Year, "select count(*) from shiwake1 where remarks = '決算'").Rows(0)(0))
+        Assert.Equal(DBNull.Value, Query(Common, "select kessan1 from kaikeinendo").Rows(0)(0))
+    End Sub
+
+    ' Job 8, an empty ledger
+    <Fact>
+    Public Sub EmptyLedgerShowsNoWorksheet()
+        Execute(Year, "truncate table motocho1")
+        App.Post(Sub() Main.精算表の表示SToolStripMenuItem.PerformClick())
+        Assert.Equal("テーブル(motocho1)の行数がゼロでしたので処理を中止します", Answer())
+    End Sub
 End Class
