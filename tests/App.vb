@@ -164,7 +164,7 @@ Public Module App
 
     Public ReadOnly ShiftJis As Text.Encoding = Text.Encoding.GetEncoding("shift_jis")
 
-    Private Function NewFile() As String
+    Public Function NewFile() As String
         Return IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".csv")
     End Function
 

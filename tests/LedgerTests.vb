@@ -13,11 +13,11 @@ Public Class LedgerTests
                 "('2014-02-01', '1101', 10000, '1301', 10000, '元入れ'), ('2014-03-01', '1101', 5000, '1501', 5000, '売上')," &
                 "('2014-04-01', '1401', 3000, '1101', 3000, '減価償却')")
         Restart()
-        Assert.Equal("仕訳帳から総勘定元帳へ転記が終了しました （3件）", Post())
+        Assert.Equal("仕訳帳から総勘定元帳へ転記が終了しました （3件）", PostToLedger())
     End Sub
 
-    Private Overloads Function Post() As String
-        App.Post(Sub() Main.総勘定元帳へ転記ToolStripMenuItem.PerformClick())
+    Private Function PostToLedger() As String
+        Post(Sub() Main.総勘定元帳へ転記ToolStripMenuItem.PerformClick())
         Return Answer()
     End Function
 
@@ -28,14 +28,14 @@ Public Class LedgerTests
 
     Private Sub CloseYear()
         Dim f = Worksheet()
-        App.Post(Sub() f.Button2.PerformClick(), f)
+        Post(Sub() f.Button2.PerformClick(), f)
         Assert.StartsWith("決算処理を終了し、帳簿類を締め切りました。", Answer())
     End Sub
 
     ' Job 7, post to ledger
     <Fact>
     Public Sub PostingWritesTwoLedgerRowsPerEntryEveryTime()
-        Assert.Equal("仕訳帳から総勘定元帳へ転記が終了しました （3件）", Post())
+        Assert.Equal("仕訳帳から総勘定元帳へ転記が終了しました （3件）", PostToLedger())
         Assert.Equal({"1101,1301,1,10000,", "1301,1101,1,,10000", "1101,1501,2,5000,", "1501,1101,2,,5000", "1401,1101,3,3000,", "1101,1401,3,,3000"},
                      Rows(Year, "select kamoku, tekiyo, id, DrAmount, CrAmount from motocho1 order by serial"))
     End Sub
@@ -53,8 +53,8 @@ Public Class LedgerTests
     <Fact>
     Public Sub WorksheetIsWrittenAsCsv()
         Dim f = Worksheet()
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".csv")
-        App.Post(Sub() f.Button1.PerformClick(), f)
+        Dim file = NewFile()
+        Post(Sub() f.Button1.PerformClick(), f)
         ChooseFile(file)
         Assert.Equal("7行分のデータを書き出しました", Answer())
         Assert.Equal({"精算表,2014年度,農業", ",残高試算表,,損益計算書,,貸借対照表", "勘定科目,借方,貸方,借方,貸方,借方,貸方",
@@ -76,9 +76,9 @@ Public Class LedgerTests
                  Main.TextBox4.Text = "1000"
                  Main.TextBox6.Text = "追加"
              End Sub)
-        App.Post(Sub() Main.BtnGenkinKicho.PerformClick())
+        Post(Sub() Main.BtnGenkinKicho.PerformClick())
         Assert.StartsWith("既に決算処理により帳簿類が締め切られています", Answer())
-        App.Post(Sub() Main.BtnShiwakeKicho.PerformClick())
+        Post(Sub() Main.BtnShiwakeKicho.PerformClick())
         Assert.StartsWith("既に決算処理により帳簿類が締め切られています", Answer())
         Assert.Equal(0L, Query(Year, "select count(*) from genkin1").Rows(0)(0))
     End Sub
@@ -87,11 +87,11 @@ Public Class LedgerTests
     <Fact>
     Public Sub CancellingTheClosingDeletesItsEntries()
         CloseYear()
-        App.Post(Sub() Main.決算処理の取消DToolStripMenuItem.PerformClick())
+        Post(Sub() Main.決算処理の取消DToolStripMenuItem.PerformClick())
         Assert.Equal("仕訳帳から決算に関連する項目を削除し、決算日を未記入にしました", Answer())
         Assert.Equal(DBNull.Value, Query(Common, "select kessan1 from kaikeinendo").Rows(0)(0))
         Assert.Equal(3L, Query(Year, "select count(*) from shiwake1").Rows(0)(0))
-        App.Post(Sub() Main.決算処理の取消DToolStripMenuItem.PerformClick())
+        Post(Sub() Main.決算処理の取消DToolStripMenuItem.PerformClick())
         Assert.Equal("決算処理は未処理です", Answer())
     End Sub
 
@@ -112,7 +112,7 @@ Public Class LedgerTests
     Public Sub ClosingWithoutDepreciationAsksFirst()
         Execute(Year, "delete from motocho1 where kamoku = '1401' or tekiyo = '1401'")
         Dim f = Worksheet()
-        App.Post(Sub() f.Button2.PerformClick(), f)
+        Post(Sub() f.Button2.PerformClick(), f)
         Assert.Equal("減価償却費が見当たりませんが、決算処理を続行しますか？", Answer("Cancel"))
         Assert.Equal(0L, Query(Year, "select count(*) from shiwake1 where remarks = '決算'").Rows(0)(0))
         Assert.Equal(DBNull.Value, Query(Common, "select kessan1 from kaikeinendo").Rows(0)(0))
@@ -122,7 +122,7 @@ Public Class LedgerTests
     <Fact>
     Public Sub EmptyLedgerShowsNoWorksheet()
         Execute(Year, "truncate table motocho1")
-        App.Post(Sub() Main.精算表の表示SToolStripMenuItem.PerformClick())
+        Post(Sub() Main.精算表の表示SToolStripMenuItem.PerformClick())
         Assert.Equal("テーブル(motocho1)の行数がゼロでしたので処理を中止します", Answer())
     End Sub
 End Class
