@@ -8,7 +8,6 @@ Namespace My
             Dim culture As New Globalization.CultureInfo("ja-JP")
             culture.NumberFormat.CurrencySymbol = "\"
             Threading.Thread.CurrentThread.CurrentCulture = culture
-            IO.File.AppendAllText("/tmp/startup.txt", Threading.Thread.CurrentThread.ManagedThreadId & " " & Threading.Thread.CurrentThread.CurrentCulture.Name & vbLf)
         End Sub
     End Class
 End Namespace
