@@ -672,6 +672,8 @@ retit:
 
     Private Sub データベースDToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles データベースDToolStripMenuItem.Click
         Form2.ShowDialog()                              '新規データベースの作成
+        ' Form2 points conFY at the new database to make its tables; the window stays on the year it shows.
+        makeConFY(ds0.Tables("lastused").Rows(0).Item("nameDB"))
     End Sub
 
     Private Sub 開くOToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 開くOToolStripMenuItem.Click

@@ -18,6 +18,7 @@ Public Class YearTests
     <Fact>
     Public Sub NewYearGetsItsDatabaseWithNineTables()
         Assert.Equal("データベース(FY2015)を作成し空のテーブルを作成しました", NewYearFromMenu("2015", "FY2015"))
+        Assert.Contains("Database=FY2014", OnUi(Function() Main.conFY))
         Assert.Equal(9L, Query(Common, "select count(*) from information_schema.tables where table_schema = 'FY2015'").Rows(0)(0))
         Assert.Equal("2014,2015", String.Join(",", Query(Common, "select nendo from kaikeinendo order by nendo").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
     End Sub
