@@ -16,6 +16,7 @@ Public Class StartTests
     Public Sub FirstStartMakesTheYearThenLaterStartsShowItsBalance()
         Start()
         Assert.Contains("kaikeinendo", Answer("Yes"))
+        Assert.Equal("入力内容が不適切です", CreateYear("13", "FY2013"))
         Assert.Equal("データベース(FY2015)を作成し空のテーブルを作成しました", CreateYear("2015", "FY2015"))
         Assert.Equal({"2015年度", "\0"}, OnUi(Function() {Main.LbNendo.Text, Main.lblZandaka.Text}))
         Assert.Equal(15, OnUi(Function() Main.ds0.Tables("kanjokamoku").Rows.Count))
