@@ -24,10 +24,10 @@ Public Class Form2
                         Exit Sub
                     End If
                 Next
-            Else
-                ' With no year table loaded, the registry tables are created first. The one
-                ' lastused row inserted here, only for a year that passes the check below, gets id 1
-                ' in the new table, and that is the row Form3 updates.
+            ElseIf (Me.TbNendo.TextLength = 4) And (nendo > 2013) Then
+                ' With no year table loaded, the registry tables are created first, only for a year
+                ' that passes the check below. The one lastused row inserted here gets id 1 in the
+                ' new table, and that is the row Form3 updates.
                 Dim sql As String
                 sql = "create table kaikeinendo(nendo  INT(4) not null ,kisyu DATE not null, kimatsu DATE not null, nameDB CHAR(10) not null, kessan1 DATE default null, kessan2 DATE default null, kessan3 DATE default null, PRIMARY KEY (nendo) )CHARSET=sjis; "
                 If Not DataBaseModule.NonQueryCommand(Form1.conStr, sql) Then
@@ -38,7 +38,7 @@ Public Class Form2
                     Debug.Print("SQL: " & sql)
                 End If
                 sql = "INSERT INTO lastused (nendo, nameDB) values('" + MySqlHelper.EscapeString(Me.TbNendo.Text) + "', '" + MySqlHelper.EscapeString(Me.TbNameDB.Text) + "');"
-                If (Me.TbNendo.TextLength = 4) And (nendo > 2013) AndAlso Not DataBaseModule.NonQueryCommand(Form1.conStr, sql) Then
+                If Not DataBaseModule.NonQueryCommand(Form1.conStr, sql) Then
                     Debug.Print("SQL: " & sql)
                 End If
             End If
