@@ -149,8 +149,10 @@ skip_read_CommonTable:
             ' instead.
             conStr = "Database=kaikei3;User ID=" & sUSER & ";Password=" & sPASS & ";Data Source=" & sSERVER
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
             MsgBox("INIファイル(kaikei3.ini)が見当たりません")
             Me.Close()
+            Exit Sub
         End Try
 
 
@@ -186,23 +188,23 @@ skip_read_CommonTable:
         If textbox.Text.Length = 0 Then
             strSentence = "kaikei='" & (TabControl1.SelectedIndex + 1).ToString & "'"
         ElseIf textbox.Text.Length = 1 Then
-            strSentence = "kaikei='" & textbox.Text & "'"
+            strSentence = "kaikei='" & textbox.Text.Replace("'", "''") & "'"
         ElseIf textbox.Text.Length = 2 Or textbox.Text.Length = 3 Then
-            strSentence = "kaikei='" & textbox.Text.Substring(0, 1) & "' and kanjo='" & textbox.Text.Substring(1, 1) & "'"
+            strSentence = "kaikei='" & textbox.Text.Substring(0, 1).Replace("'", "''") & "' and kanjo='" & textbox.Text.Substring(1, 1).Replace("'", "''") & "'"
         ElseIf textbox.Text.Length = 4 Then
-            strSentence = "code='" & textbox.Text & "'"
+            strSentence = "code='" & textbox.Text.Replace("'", "''") & "'"
         End If
         dr = ds0.Tables("kanjokamoku").Select(strSentence)
         FillLbKamoku(dr)
     End Sub
     ''' <summary>
-    ''' A division digit of "0" is accepted on every tab; any other digit must equal the tab index +
-    ''' 1. A non-digit makes CInt throw.
+    ''' A division digit of "0" is accepted on every tab; any other character must be the digit of
+    ''' the tab index + 1.
     ''' </summary>
     Public Function kamokuInitialCheck(ByVal kaikei As String) As Boolean
         If kaikei = "0" Then
             Return True
-        ElseIf TabControl1.SelectedIndex + 1 = CInt(kaikei) Then
+        ElseIf kaikei = (TabControl1.SelectedIndex + 1).ToString Then
             Return True
         Else
             Return False
@@ -225,7 +227,7 @@ skip_read_CommonTable:
             Return result
         End If
 
-        Dim dr() As DataRow = ds0.Tables("kanjokamoku").Select("code = '" & strCode & "'")
+        Dim dr() As DataRow = ds0.Tables("kanjokamoku").Select("code = '" & strCode.Replace("'", "''") & "'")
         If dr.Count > 0 Then
             result = True
         Else
@@ -403,6 +405,11 @@ retit:
                 cmdstr += (inpData.zandaka.ToString & "', '" & MySqlHelper.EscapeString(TextBox6.Text) & "');")
                 If Not NonQueryCommand(conFY, cmdstr) Then
                     Debug.Print("SQL: " & cmdstr)
+                    ' The entry stays in the boxes, and the balance goes back to what is stored.
+                    inpData.zandaka -= inpData.syushi
+                    lblZandaka.Text = inpData.zandaka.ToString("C")
+                    MsgBox("現金出納帳への記帳に失敗しました")
+                    Exit Sub
                 End If
 
                 '仕訳帳用の変数へ更新
@@ -624,6 +631,8 @@ retit:
                     TbD0.Text & "', '" & txtCode.ToString & "', '" & MySqlHelper.EscapeString(TbRemarks.Text) & "');"
                 If Not NonQueryCommand(conFY, cmdstr) Then
                     Debug.Print("SQL: " & cmdstr)
+                    MsgBox("仕訳帳への記帳に失敗しました")
+                    Exit Sub
                 End If
 
                 ' The date is kept for the next entry.
@@ -719,6 +728,8 @@ retit:
                 sqltext = "truncate table " & destnTable & ";"
                 If Not NonQueryCommand(conFY, sqltext) Then
                     Debug.Print("SQL: " & sqltext)
+                    MsgBox("テーブル(" & destnTable & ")が開けませんでした")
+                    Exit Sub
                 End If
                 For i = 0 To rCount - 1
                     Id = ds.Tables(sourceTable).Rows(i).Item("id")
@@ -763,8 +774,8 @@ retit:
     End Sub
     ''' <summary>
     ''' Order matters here. The closing date is reset to "NULL" before anything is deleted, so a
-    ''' failed reset leaves the journal untouched. Only rows whose remarks are exactly '決算' in the
-    ''' current tab's journal are removed.
+    ''' failed reset leaves the journal untouched, and a failed delete puts the date back. Only rows
+    ''' whose remarks are exactly '決算' in the current tab's journal are removed.
     ''' </summary>
     Private Sub 決算処理の取消DToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 決算処理の取消DToolStripMenuItem.Click
         Dim kessanDate As String = ""
@@ -787,8 +798,13 @@ retit:
             cmdstr = "delete from " & tableName & " where remarks = '決算'"
             If Not NonQueryCommand(conFY, cmdstr) Then
                 Debug.Print("SQL: " & cmdstr)
+                SeisanForm.SetKessanDate(nendo, kessanDate)
+                ds0.Clear()
+                ReadCommonTable()
+                MsgBox("仕訳帳から決算に関連する項目を削除できませんでした")
+            Else
+                MsgBox("仕訳帳から決算に関連する項目を削除し、決算日を未記入にしました")
             End If
-            MsgBox("仕訳帳から決算に関連する項目を削除し、決算日を未記入にしました")
 
         End If
 

@@ -19,6 +19,12 @@ Public Class CashBookTests
                  Main.TextBox6.Text = "元入れ"
              End Sub)
         Assert.Equal("\1,000", OnUi(Function() Main.TextBox4.Text))
+        ' A write the database refuses is reported and keeps the entry and the balance.
+        Execute(Year, "rename table genkin1 to broken")
+        Post(Sub() Main.BtnGenkinKicho.PerformClick())
+        Assert.Equal("現金出納帳への記帳に失敗しました", Answer())
+        Assert.Equal({"\0", "元入れ"}, OnUi(Function() {Main.lblZandaka.Text, Main.TextBox6.Text}))
+        Execute(Year, "rename table broken to genkin1")
         OnUi(Sub() Main.BtnGenkinKicho.PerformClick())
         Dim row = Query(Year, "select * from genkin1").Rows.Cast(Of DataRow).Single()
         Assert.Equal({"2014/03/15", "1301", "1000", "", "1000", "元入れ"}, {CDate(row("hizuke")).ToString("yyyy/MM/dd"), row("code"), row("syunyu").ToString, row("shisyutsu").ToString, row("zandaka").ToString, row("tekiyo")})

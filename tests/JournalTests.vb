@@ -23,6 +23,12 @@ Public Class JournalTests
     <Fact>
     Public Sub EntryIsRecordedWithTheSameAmountOnBothSides()
         Fill("4/1", "1401", "3000", "1101", "減価償却")
+        ' A write the database refuses is reported and keeps the entry.
+        Execute(Year, "rename table shiwake1 to broken")
+        Post(Sub() Main.BtnShiwakeKicho.PerformClick())
+        Assert.Equal("仕訳帳への記帳に失敗しました", Answer())
+        Assert.Equal("減価償却", OnUi(Function() Main.TbRemarks.Text))
+        Execute(Year, "rename table broken to shiwake1")
         OnUi(Sub() Main.BtnShiwakeKicho.PerformClick())
         Dim row = Query(Year, "select * from shiwake1").Rows.Cast(Of DataRow).Single()
         Assert.Equal({"2014/04/01", "1401", "3000", "1101", "3000", "減価償却"}, {CDate(row("yyyymmdd")).ToString("yyyy/MM/dd"), row("DrCode"), row("DrAmount").ToString, row("CrCode"), row("CrAmount").ToString, row("remarks")})

@@ -87,6 +87,12 @@ Public Class LedgerTests
     <Fact>
     Public Sub CancellingTheClosingDeletesItsEntries()
         CloseYear()
+        ' A delete the database refuses is reported, and the year stays closed.
+        Execute(Year, "rename table shiwake1 to broken")
+        Post(Sub() Main.決算処理の取消DToolStripMenuItem.PerformClick())
+        Assert.Equal("仕訳帳から決算に関連する項目を削除できませんでした", Answer())
+        Assert.Equal(Date.Today, Query(Common, "select kessan1 from kaikeinendo").Rows(0)(0))
+        Execute(Year, "rename table broken to shiwake1")
         Post(Sub() Main.決算処理の取消DToolStripMenuItem.PerformClick())
         Assert.Equal("仕訳帳から決算に関連する項目を削除し、決算日を未記入にしました", Answer())
         Assert.Equal(DBNull.Value, Query(Common, "select kessan1 from kaikeinendo").Rows(0)(0))
