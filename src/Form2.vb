@@ -7,8 +7,8 @@ Public Class Form2
 
     ''' <summary>
     ''' Registers a new fiscal year and creates its database with empty cash book, journal and
-    ''' ledger tables. A failed SQL step is only printed to debug output, and the steps after it
-    ''' still run.
+    ''' ledger tables. A failed SQL step is printed to debug output, and the steps after it still
+    ''' run. If the year's row, the database or a table failed, the form says so and stays open.
     ''' </summary>
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim nendo As Integer = Form1.isValidAsInteger(Me.TbNendo.Text)
@@ -47,6 +47,7 @@ Public Class Form2
             If (Me.TbNendo.TextLength = 4) And (nendo > 2013) Then
 
                 Dim sql As String
+                Dim created As Boolean = True
                 ' There is no column list, so the values must follow the column order of
                 ' kaikeinendo: year, start date, end date, database name, then three nullable
                 ' dates. For 2014 the period is 2014-01-01 to 2014-12-31.
@@ -56,6 +57,7 @@ Public Class Form2
                 sql = sql + MySqlHelper.EscapeString(Me.TbNameDB.Text) + "', null, null, null);"
                 If Not DataBaseModule.NonQueryCommand(Form1.conStr, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
                 Debug.Print("SQL: " & sql)
                 ' The cached table is emptied before the refill so it matches the server,
@@ -73,6 +75,7 @@ Public Class Form2
                 sql = "CREATE DATABASE IF NOT EXISTS `" + Me.TbNameDB.Text.Replace("`", "``") + "` DEFAULT CHARACTER SET SJIS;"
                 If Not DataBaseModule.NonQueryCommand(Form1.conStr, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 ' This must run before the table creation below, which all goes through conFY.
@@ -92,6 +95,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(id));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 sql = "create table genkin2 ("
@@ -105,6 +109,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(id));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 sql = "create table genkin3 ("
@@ -118,6 +123,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(id));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 ' Both debit and credit columns allow null, so a row may carry one side only.
@@ -132,6 +138,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(id));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 sql = "create table shiwake2 ("
@@ -145,6 +152,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(id));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 sql = "create table shiwake3 ("
@@ -158,6 +166,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(id));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 ' serial is the key here; id is a plain required column, not unique.
@@ -175,6 +184,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(serial));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 sql = "create table motocho2 ("
@@ -191,6 +201,7 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(serial));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
                 sql = "create table motocho3 ("
@@ -207,10 +218,15 @@ Public Class Form2
                 sql = sql & "PRIMARY KEY(serial));"
                 If Not DataBaseModule.NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    created = False
                 End If
 
-                MsgBox("データベース(" + Me.TbNameDB.Text + ")を作成し空のテーブルを作成しました")
-                Me.Close()
+                If created Then
+                    MsgBox("データベース(" + Me.TbNameDB.Text + ")を作成し空のテーブルを作成しました")
+                    Me.Close()
+                Else
+                    MsgBox("会計年度の登録またはデータベースの作成に失敗しました")
+                End If
             Else
                 MsgBox("入力内容が不適切です")
             End If

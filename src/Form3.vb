@@ -34,6 +34,8 @@ Public Class Form3
                 sql += "where id = 1;"
                 If Not DataBaseModule.NonQueryCommand(Form1.conStr, sql) Then
                     Debug.Print("SQL: " & sql)
+                    MsgBox("テーブル(lastused)の更新に失敗しました")
+                    Exit Sub
                 End If
 
                 ' Refilled before row 0 is read below, so makeConFY gets the name just written.

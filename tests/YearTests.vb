@@ -30,7 +30,10 @@ Public Class YearTests
         Assert.Equal("指定された会計年度のデータベースは既に存在します", CreateYear("2014", "FY2014b"))
         Dim f2 = WaitFor(Of Form2)()
         Post(Sub() f2.Button2.PerformClick(), f2)
+        WaitGone(f2)
         Assert.Equal(1L, Query(Common, "select count(*) from kaikeinendo").Rows(0)(0))
+        ' Without a name no database is made, and the form says so.
+        Assert.Equal("会計年度の登録またはデータベースの作成に失敗しました", NewYearFromMenu("2015", ""))
     End Sub
 
     ' Job 3, open a fiscal year
@@ -43,10 +46,16 @@ Public Class YearTests
         NewYearFromMenu("2015", "FY2015")
         Assert.Equal({"2014  FY2014", "2015  FY2015"}, OpenDialogYears())
         f3 = WaitFor(Of Form3)()
+        ' A lastused the database does not update leaves the shown year as it was.
+        Execute(Common, "rename table lastused to broken")
         Post(Sub()
                  f3.ComboBox1.SelectedIndex = 1
                  f3.Button1.PerformClick()
              End Sub, f3)
+        Assert.Equal("テーブル(lastused)の更新に失敗しました", Answer())
+        Assert.Equal("2014年度", OnUi(Function() Main.LbNendo.Text))
+        Execute(Common, "rename table broken to lastused")
+        Post(Sub() f3.Button1.PerformClick(), f3)
         WaitGone(f3)
         Dim lastused = Query(Common, "select nendo, nameDB from lastused").Rows.Cast(Of DataRow).Single()
         Assert.Equal({"2015", "FY2015"}, {lastused(0).ToString, lastused(1)})
