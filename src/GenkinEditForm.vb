@@ -54,15 +54,16 @@ Public Class GenkinEditForm
         ' The book is taken from the main form's selected tab at click time.
         Dim tblGenkin As String = Form1.TableGenkin(Form1.TabControl1.SelectedIndex)
         Dim sqlStr As String = ""
-        ' A failed delete only prints the SQL to debug output, and the row is removed from the
-        ' grid anyway.
+        ' A failed delete is reported, and its row stays in the grid.
         For Each row As DataGridViewRow In DataGridView1.SelectedRows
             If Not row.IsNewRow Then
                 sqlStr = "delete from " & tblGenkin & " where id = '" & SqlText(row.Cells(0).Value) & "';"
                 If Not NonQueryCommand(Form1.conFY, sqlStr) Then
                     Debug.Print("SQL: " & sqlStr)
+                    MsgBox("現金出納帳の削除に失敗しました")
+                Else
+                    DataGridView1.Rows.Remove(row)
                 End If
-                DataGridView1.Rows.Remove(row)
 
             End If
         Next
@@ -73,11 +74,12 @@ Public Class GenkinEditForm
         Dim sqlStr As String = "update " & tblGenkin & " set "
         Dim editRow As DataGridViewRow
 
-        ' Only the row holding the current cell is saved.
+        ' Only the row holding the current cell is saved; an empty grid has none.
+        If DataGridView1.CurrentCell Is Nothing Then Exit Sub
         editRow = DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex)
         If Not editRow.IsNewRow Then
             Dim dateYMD As String = editRow.Cells(1).Value
-            dateYMD.Replace("/", "-")
+            dateYMD = dateYMD.Replace("/", "-")
             sqlStr = sqlStr & "hizuke = '" & SqlText(dateYMD) & "', "
             sqlStr = sqlStr & "code = '" & SqlText(editRow.Cells(2).Value) & "', "
             ' An empty income cell is sent as SQL NULL, not as the '' that SqlText would give.
@@ -98,6 +100,7 @@ Public Class GenkinEditForm
 
             If Not NonQueryCommand(Form1.conFY, sqlStr) Then
                 Debug.Print("SQL: " & sqlStr)
+                MsgBox("現金出納帳の更新に失敗しました")
             Else
                 MsgBox("現金出納帳を更新しました")
             End If

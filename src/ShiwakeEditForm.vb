@@ -72,11 +72,13 @@ Public Class ShiwakeEditForm
             If Not R.IsNewRow Then
                 sql = "delete from " & tbl & _
                     " where id = '" & SqlText(R.Cells(0).Value) & "';"
+                ' The row leaves the grid only when the delete succeeded.
                 If Not NonQueryCommand(Form1.conFY, sql) Then
                     Debug.Print("SQL: " & sql)
+                    MsgBox("仕訳帳の削除に失敗しました")
+                Else
+                    Me.DataGridView1.Rows.Remove(R)
                 End If
-                ' The row leaves the grid whether or not the delete succeeded.
-                Me.DataGridView1.Rows.Remove(R)
             End If
         Next
     End Sub
@@ -87,7 +89,8 @@ Public Class ShiwakeEditForm
         Dim tbl As String = Form1.TableShiwake(Form1.TabControl1.SelectedIndex)
         Dim sql As String = "update " & tbl & " set "
         Dim R As DataGridViewRow
-        ' Only the row holding the current cell is saved.
+        ' Only the row holding the current cell is saved; an empty grid has none.
+        If Me.DataGridView1.CurrentCell Is Nothing Then Exit Sub
         R = DataGridView1.Rows(Me.DataGridView1.CurrentCell.RowIndex)
 
         If Not R.IsNewRow Then
@@ -103,6 +106,7 @@ Public Class ShiwakeEditForm
             sql = sql & "where id = '" & SqlText(R.Cells(0).Value) & "';"
             If Not NonQueryCommand(Form1.conFY, sql) Then
                 Debug.Print("SQL: " & sql)
+                MsgBox("仕訳帳の更新に失敗しました")
             Else
                 MsgBox("仕訳帳を更新しました")
             End If
