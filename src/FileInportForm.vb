@@ -10,12 +10,12 @@ Public Class FileInportForm
     ''' <summary>
     ''' Splits one line on commas into col, without treating quotes specially. Empty input adds
     ''' nothing, and a trailing comma adds no last empty field, so "1,a," gives 2 columns and "1,,a"
-    ''' gives 3.
+    ''' gives 3. Spaces are trimmed from the text left before each field, so " 1, 2" gives "1", "2".
     ''' </summary>
     Private Sub AnalyzeCsvLine(ByVal csvText As String, ByRef col As ArrayList)
         Do While csvText.Length > 0
 
-            csvText.Trim(" "c)
+            csvText = csvText.Trim(" "c)
             Dim pos = csvText.IndexOf(","c)
 
             If pos < 0 Then
@@ -50,6 +50,7 @@ Public Class FileInportForm
         Dim SQL As String = ""
 
         Dim i, j As Integer
+        Dim errcount As Integer = 0
 
         ' One closing text per column. Seven values give the form ('v0', 'v1', ... 'v6'); the last
         ' entry ends the statement.
@@ -116,6 +117,7 @@ Public Class FileInportForm
         For i = 0 To contentsDicArray.Count - 1
             contentsLineArray.Clear()
             AnalyzeCsvLine(contentsDicArray.Item(i), contentsLineArray)
+            If contentsLineArray.Count = 0 Then Continue For
 
             ' Only rows whose first field is exactly "1", "2" or "3" count. A header or any other
             ' row is ignored.
@@ -143,8 +145,8 @@ Public Class FileInportForm
 
         ' テーブルの内容をクリア（クリアしないと重複エラーが出る）
         SQL = "truncate table kanjokamoku;"
-        ' The table is emptied before any insert. A failed statement is only written to debug
-        ' output and the import goes on.
+        ' The table is emptied before any insert. A failed statement is written to debug output
+        ' and the import goes on; failed inserts are counted and reported at the end.
         If Not NonQueryCommand(Form1.conStr, SQL) Then
             Debug.Print("SQL: " & SQL)
         End If
@@ -158,6 +160,7 @@ Public Class FileInportForm
 
             ' 1行を解析してArrayListへ格納
             AnalyzeCsvLine(contentsDicArray.Item(i), contentsLineArray)
+            If contentsLineArray.Count = 0 Then Continue For
 
             ' 会計分類が1,2,3のデータを処理する
             If contentsLineArray.Item(0) = "1" Or contentsLineArray.Item(0) = "2" Or contentsLineArray.Item(0) = "3" Then
@@ -177,6 +180,7 @@ Public Class FileInportForm
 
                     If Not NonQueryCommand(Form1.conStr, SQL) Then
                         Debug.Print("SQL: " & SQL)
+                        errcount += 1
                     End If
 
                 Else
@@ -192,6 +196,8 @@ Public Class FileInportForm
         If Not FillTable(Form1.ds0, "kanjokamoku", Form1.conStr) Then
             MsgBox("テーブル(kanjokamoku)が開けませんでした")
             Exit Sub
+        ElseIf errcount > 0 Then
+            MsgBox(errcount.ToString & "行分のデータを登録できませんでした")
         Else
             MsgBox("勘定科目定義を更新しました")
         End If
@@ -213,6 +219,7 @@ Public Class FileInportForm
         Dim aaa As DataRow()
 
         Dim i As Integer
+        Dim errcount As Integer = 0
         Dim tableName As String
         Dim col As String
 
@@ -268,11 +275,12 @@ Public Class FileInportForm
         For i = 0 To contentsDicArray.Count - 1
             contentsLineArray.Clear()
             AnalyzeCsvLine(contentsDicArray.Item(i), contentsLineArray)
+            If contentsLineArray.Count <> 7 Then Continue For
 
             yyyymmdd = contentsLineArray.Item(0)
 
             ' A date must be 10 characters with "/" at index 4, as in yyyy/mm/dd. Rows that do not
-            ' match, such as a header, are skipped and not checked.
+            ' match, such as a header, and rows of another width are skipped and not checked.
             If yyyymmdd.Length = 10 And yyyymmdd.IndexOf("/") = 4 Then
 
                 ' 会計年度のチェック
@@ -300,7 +308,7 @@ Public Class FileInportForm
                     Exit For
                 End If
                 ' 勘定科目が定義されている勘定科目コードであること
-                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = " & col)
+                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
                 If aaa Is Nothing OrElse aaa.Length = 0 Then
                     MsgBox("未定義の勘定科目コードが含まれています")
                     linecount = 0
@@ -347,6 +355,7 @@ Public Class FileInportForm
 
             ' 1行を解析してArrayListへ格納
             AnalyzeCsvLine(contentsDicArray.Item(i), contentsLineArray)
+            If contentsLineArray.Count = 0 Then Continue For
 
             ' CSV第1カラムの書式チェック
             yyyymmdd = contentsLineArray.Item(0)
@@ -354,7 +363,7 @@ Public Class FileInportForm
             ' Uses the same date test as the check pass, so exactly the rows that were checked get
             ' inserted.
             If yyyymmdd.Length = 10 And yyyymmdd.IndexOf("/") = 4 Then
-                yyyymmdd.Replace("/", "-")
+                yyyymmdd = yyyymmdd.Replace("/", "-")
 
                 ' カラム数のチェック
                 If contentsLineArray.Count = 7 Then
@@ -383,6 +392,7 @@ Public Class FileInportForm
 
                     If Not NonQueryCommand(Form1.conFY, SQL) Then
                         Debug.Print("SQL: " & SQL)
+                        errcount += 1
                     End If
 
                 Else
@@ -393,7 +403,11 @@ Public Class FileInportForm
 
         Next
 
-        MsgBox("現金出納帳を更新しました")
+        If errcount > 0 Then
+            MsgBox(errcount.ToString & "行分のデータを登録できませんでした")
+        Else
+            MsgBox("現金出納帳を更新しました")
+        End If
         Exit Sub
 
     End Sub
@@ -412,6 +426,7 @@ Public Class FileInportForm
         Dim aaa As DataRow()
 
         Dim i As Integer
+        Dim errcount As Integer = 0
         Dim tableName As String
         Dim col As String
 
@@ -468,6 +483,7 @@ Public Class FileInportForm
         For i = 0 To contentsDicArray.Count - 1
             contentsLineArray.Clear()
             AnalyzeCsvLine(contentsDicArray.Item(i), contentsLineArray)
+            If contentsLineArray.Count <> 9 Then Continue For
 
             yyyymmdd = contentsLineArray.Item(1)
 
@@ -497,7 +513,7 @@ Public Class FileInportForm
                     Exit For
                 End If
                 ' 勘定科目が定義されている勘定科目コードであること
-                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = " & col)
+                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
                 If aaa Is Nothing OrElse aaa.Length = 0 Then
                     MsgBox("未定義の勘定科目コードが含まれています")
                     linecount = 0
@@ -520,7 +536,7 @@ Public Class FileInportForm
                     Exit For
                 End If
                 ' 勘定科目が定義されている勘定科目コードであること
-                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = " & col)
+                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
                 If aaa Is Nothing OrElse aaa.Length = 0 Then
                     MsgBox("未定義の勘定科目コードが含まれています")
                     linecount = 0
@@ -567,12 +583,13 @@ Public Class FileInportForm
 
             ' 1行を解析してArrayListへ格納
             AnalyzeCsvLine(contentsDicArray.Item(i), contentsLineArray)
+            If contentsLineArray.Count < 2 Then Continue For
 
             ' CSV第2カラムの書式チェック
             yyyymmdd = contentsLineArray.Item(1)
 
             If yyyymmdd.Length = 10 And yyyymmdd.IndexOf("/") = 4 Then
-                yyyymmdd.Replace("/", "-")
+                yyyymmdd = yyyymmdd.Replace("/", "-")
 
                 ' カラム数のチェック
                 If contentsLineArray.Count = 9 Then
@@ -592,6 +609,7 @@ Public Class FileInportForm
 
                     If Not NonQueryCommand(Form1.conFY, SQL) Then
                         Debug.Print("SQL: " & SQL)
+                        errcount += 1
                     End If
                     Debug.Print("SQL: " & SQL)
 
@@ -603,7 +621,11 @@ Public Class FileInportForm
 
         Next
 
-        MsgBox("仕訳帳を更新しました")
+        If errcount > 0 Then
+            MsgBox(errcount.ToString & "行分のデータを登録できませんでした")
+        Else
+            MsgBox("仕訳帳を更新しました")
+        End If
 
 
         Exit Sub
