@@ -184,7 +184,7 @@ Partial Class SeisanForm
         '
         'SaveFileDialog1
         '
-        Me.SaveFileDialog1.Filter = """csv file|*.csv"""
+        Me.SaveFileDialog1.Filter = "csv file|*.csv"
         '
         'SeisanForm
         '
