@@ -46,23 +46,23 @@ Public Class Form1
         Dim zandaka As Integer = 0              '残額は０
 
         TabControl1.SelectedIndex = 0
-        Dim TabName As String
-        TabName = TableGenkin(TabControl1.SelectedIndex)
+        Dim tableName As String
+        tableName = TableGenkin(TabControl1.SelectedIndex)
 
-        If ds.Tables.Contains(TabName) = True Then
-            ds.Tables(TabName).Clear()
+        If ds.Tables.Contains(tableName) = True Then
+            ds.Tables(tableName).Clear()
         End If
 
-        If Not FillTable(ds, TabName, conFY) Then
+        If Not FillTable(ds, tableName, conFY) Then
             lblZandaka.Text = "\0"
         Else
             Dim recCount As Integer
-            recCount = ds.Tables(TabName).Rows.Count
+            recCount = ds.Tables(tableName).Rows.Count
             For i = 0 To recCount - 1
-                If Not IsDBNull(ds.Tables(TabName).Rows(i)("syunyu")) Then
-                    zandaka += ds.Tables(TabName).Rows(i)("syunyu")
-                ElseIf Not IsDBNull(ds.Tables(TabName).Rows(i)("shisyutsu")) Then
-                    zandaka -= ds.Tables(TabName).Rows(i)("shisyutsu")
+                If Not IsDBNull(ds.Tables(tableName).Rows(i)("syunyu")) Then
+                    zandaka += ds.Tables(tableName).Rows(i)("syunyu")
+                ElseIf Not IsDBNull(ds.Tables(tableName).Rows(i)("shisyutsu")) Then
+                    zandaka -= ds.Tables(tableName).Rows(i)("shisyutsu")
                 End If
             Next
 
@@ -124,10 +124,10 @@ skip_read_CommonTable:
         Dim str As String
         str = ""
         Debug.Print("program started: " & Now())
-        Dim assembly As String
+        Dim exeFolder As String
         Try
-            assembly = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
-            sr = New StreamReader(assembly & InitFileName)
+            exeFolder = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
+            sr = New StreamReader(exeFolder & InitFileName)
             Do
                 str = sr.ReadLine
                 If IsNothing(str) Then Exit Do
@@ -248,19 +248,19 @@ skip_read_CommonTable:
         '失敗は -1 または -2を返す
         Dim code As Integer = 0     '返り値
         Dim str As String = ""              'パースする内容
-        Dim ii As Integer                   '「\」表示の位置
+        Dim yenPos As Integer               '「\」表示の位置
         Dim result As Integer               'パースの結果
 
         Try
             If strInteger.Length = 0 Then
                 GoTo retit
             End If
-            ii = strInteger.IndexOf("\"c.ToString())
+            yenPos = strInteger.IndexOf("\")
 
-            If ii < 0 Then
+            If yenPos < 0 Then
                 str = strInteger
             Else
-                str = strInteger.Substring(ii + 1)
+                str = strInteger.Substring(yenPos + 1)
             End If
             str = str.Replace(",", "")
             result = Integer.Parse(str)
@@ -338,10 +338,10 @@ retit:
         End If
     End Sub
     Private Sub BtnGenkinKicho_Click(sender As System.Object, e As System.EventArgs) Handles BtnGenkinKicho.Click
-        Dim nesage As Integer
+        Dim shisyutsu As Integer
         Dim kessanDate As String = ""
         Dim cmdstr As String
-        Dim txtCode As Integer
+        Dim syunyu As Integer
 
         ' A closing date other than the string "NULL" means the year is closed, and no cash entry
         ' is accepted.
@@ -355,20 +355,20 @@ retit:
             Me.ActiveControl = TextBox2
         Else '正常な入力が得られた
             '収入と支出のチェック
-            txtCode = isValidAsInteger(TextBox4.Text)
+            syunyu = isValidAsInteger(TextBox4.Text)
             inpData.syushi = 0
-            If txtCode > 0 Then
+            If syunyu > 0 Then
                 '収入
-                inpData.syushi = txtCode
-            ElseIf txtCode < 0 Then
+                inpData.syushi = syunyu
+            ElseIf syunyu < 0 Then
                 Me.ActiveControl = TextBox4
                 Exit Sub
             End If
             '支出
-            nesage = isValidAsInteger(TextBox5.Text)
-            If nesage > 0 Then
-                inpData.syushi = -1 * nesage
-            ElseIf nesage < 0 Then
+            shisyutsu = isValidAsInteger(TextBox5.Text)
+            If shisyutsu > 0 Then
+                inpData.syushi = -1 * shisyutsu
+            ElseIf shisyutsu < 0 Then
                 Me.ActiveControl = TextBox5
                 Exit Sub
             End If
@@ -451,11 +451,11 @@ retit:
     ''' </summary>
     Private Function hizukeCheck(strMM_DD As String, ByRef strYYYY_MM_DD As String) As Boolean
         Dim result As Boolean = False
-        Dim zzz As DateTime
+        Dim parsed As DateTime
 
         Try
-            zzz = DateTime.Parse(nendo.ToString & "/" & strMM_DD)
-            strYYYY_MM_DD = zzz.ToString("yyyy-MM-dd")
+            parsed = DateTime.Parse(nendo.ToString & "/" & strMM_DD)
+            strYYYY_MM_DD = parsed.ToString("yyyy-MM-dd")
             result = True
         Catch ex As Exception
             MsgBox("日付が不正です")
@@ -520,24 +520,24 @@ retit:
     Private Sub TabControl1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         Dim zandaka As Integer = 0              '残額は０
 
-        Dim TabName As String
-        TabName = TableGenkin(TabControl1.SelectedIndex)
+        Dim tableName As String
+        tableName = TableGenkin(TabControl1.SelectedIndex)
 
-        If ds.Tables.Contains(TabName) = True Then
-            ds.Tables(TabName).Clear()
+        If ds.Tables.Contains(tableName) = True Then
+            ds.Tables(tableName).Clear()
         End If
 
-        If Not FillTable(ds, TabName, conFY) Then
+        If Not FillTable(ds, tableName, conFY) Then
             inpData.zandaka = 0
             lblZandaka.Text = "\0"
         Else
             Dim recCount As Integer
-            recCount = ds.Tables(TabName).Rows.Count
+            recCount = ds.Tables(tableName).Rows.Count
             For i = 0 To recCount - 1
-                If Not IsDBNull(ds.Tables(TabName).Rows(i)("syunyu")) Then
-                    zandaka += ds.Tables(TabName).Rows(i)("syunyu")
-                ElseIf Not IsDBNull(ds.Tables(TabName).Rows(i)("shisyutsu")) Then
-                    zandaka -= ds.Tables(TabName).Rows(i)("shisyutsu")
+                If Not IsDBNull(ds.Tables(tableName).Rows(i)("syunyu")) Then
+                    zandaka += ds.Tables(tableName).Rows(i)("syunyu")
+                ElseIf Not IsDBNull(ds.Tables(tableName).Rows(i)("shisyutsu")) Then
+                    zandaka -= ds.Tables(tableName).Rows(i)("shisyutsu")
                 End If
             Next
 
@@ -551,12 +551,12 @@ retit:
     ''' message.
     ''' </summary>
     Private Sub ToCurrency(ByRef textbox As TextBox)
-        Dim code As Integer
+        Dim amount As Integer
 
         If textbox.Text.Length > 0 Then
-            code = isValidAsInteger((textbox.Text))
-            If code >= 0 Then
-                textbox.Text = code.ToString("C")
+            amount = isValidAsInteger(textbox.Text)
+            If amount >= 0 Then
+                textbox.Text = amount.ToString("C")
             End If
         End If
     End Sub
@@ -581,7 +581,7 @@ retit:
         TbF0.Text = ""
         TbRemarks.Text = ""
     End Sub
-    Private Sub BtnSihiwakeClear_Click(sender As System.Object, e As System.EventArgs) Handles BtnShiwakeClear.Click
+    Private Sub BtnShiwakeClear_Click(sender As System.Object, e As System.EventArgs) Handles BtnShiwakeClear.Click
         shiwakeGamenClear()
     End Sub
     Public Function TableShiwake(ByVal index As Integer) As String
@@ -600,7 +600,7 @@ retit:
         Dim tmp As String
         Dim kessanDate As String = ""
         Dim cmdstr As String
-        Dim txtCode As Integer
+        Dim amount As Integer
         Dim tableName As String
 
         ' Same rule as the cash book: no journal entry once the year has a closing date.
@@ -616,8 +616,8 @@ retit:
             Me.ActiveControl = TbD0
         Else '正常な入力が得られた
             '金額のチェック
-            txtCode = isValidAsInteger(TbC0.Text)
-            If txtCode < 0 Then
+            amount = isValidAsInteger(TbC0.Text)
+            If amount < 0 Then
                 Me.ActiveControl = TbA0
             ElseIf TbRemarks.Text.Length < 2 Then
                 If MsgBox("摘要欄が空白です", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then Me.ActiveControl = TbRemarks
@@ -627,8 +627,8 @@ retit:
                 ' The same amount goes to DrAmount and CrAmount, so every stored entry balances.
                 ' TbF0 is only a display copy and is never read here.
                 cmdstr = "insert into " & tableName & "(yyyymmdd, DrCode, DrAmount, CrCode, CrAmount, remarks) " & _
-                    "values('" & shiwakeData.dateStrShiwake & "', '" & TbA0.Text & "', '" & txtCode.ToString & "', '" & _
-                    TbD0.Text & "', '" & txtCode.ToString & "', '" & MySqlHelper.EscapeString(TbRemarks.Text) & "');"
+                    "values('" & shiwakeData.dateStrShiwake & "', '" & TbA0.Text & "', '" & amount.ToString & "', '" & _
+                    TbD0.Text & "', '" & amount.ToString & "', '" & MySqlHelper.EscapeString(TbRemarks.Text) & "');"
                 If Not NonQueryCommand(conFY, cmdstr) Then
                     Debug.Print("SQL: " & cmdstr)
                     MsgBox("仕訳帳への記帳に失敗しました")
