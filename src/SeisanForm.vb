@@ -52,7 +52,7 @@ Public Class SeisanForm
             zcr = zandaka.ToString
             bcr = zandaka.ToString
             Dgv.Rows.Add(code.ToString, drArray(0)("kamokumei"), zdr, zcr, sdr, scr, bdr, bcr)
-        ElseIf kanjo = 4 Then '収益科目
+        ElseIf kanjo = 4 Then '費用科目
             ' Kind 4 goes to the debit columns of the trial balance and income statement.
             zdr = zandaka.ToString
             sdr = zandaka.ToString
@@ -62,7 +62,7 @@ Public Class SeisanForm
 
             Dgv.Rows.Add(code.ToString, drArray(0)("kamokumei"), zdr, zcr, sdr, scr, bdr, bcr)
 
-        ElseIf kanjo = 5 Then '費用科目
+        ElseIf kanjo = 5 Then '収益科目
             zandaka = zandaka * (-1)
             zcr = zandaka.ToString
             scr = zandaka.ToString
@@ -73,16 +73,16 @@ Public Class SeisanForm
 
     End Sub
     Private Sub SeisanForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim ryoho As Integer
-        Dim tsdrSumAll As Integer, tscrSumAll As Integer
+        Dim cellValue As Integer
+        Dim bdrSum As Integer, bcrSum As Integer
         Dim tsdrSum As Integer, tscrSum As Integer
-        Dim kanjo As Integer
+        Dim kamoku As Integer
         Dim drAmount As Integer, crAmount As Integer
         Dim ctr As Integer '送りカウンタ
         Dim zandaka As Integer '残高
         Dim kariKaku As Integer, kashiKaku As Integer
         Dim josuu As Integer '要素の数
-        Dim rank1Kamoku As Integer
+        Dim currentKamoku As Integer
         Dim amount As Integer
         Dim junriekiAmount As Integer
 
@@ -123,17 +123,17 @@ Public Class SeisanForm
         End If
 
 
-        ' The first row seeds rank1Kamoku so the loop does not flush an empty total at its start.
-        kanjo = CInt(ds.Tables(SELECTtable).Rows(0)("kamoku"))
-        rank1Kamoku = kanjo
+        ' The first row seeds currentKamoku so the loop does not flush an empty total at its start.
+        kamoku = CInt(ds.Tables(SELECTtable).Rows(0)("kamoku"))
+        currentKamoku = kamoku
 
         josuu = ds.Tables(SELECTtable).Rows.Count
         For ctr = 0 To josuu - 1
-            kanjo = CInt(ds.Tables(SELECTtable).Rows(ctr)("kamoku"))
-            If kanjo <> rank1Kamoku Then
+            kamoku = CInt(ds.Tables(SELECTtable).Rows(ctr)("kamoku"))
+            If kamoku <> currentKamoku Then
                 zandaka = drAmount - crAmount
-                AddZandakaDGV(zandaka, rank1Kamoku)
-                rank1Kamoku = kanjo
+                AddZandakaDGV(zandaka, currentKamoku)
+                currentKamoku = kamoku
                 drAmount = 0
                 crAmount = 0
             End If
@@ -150,87 +150,87 @@ Public Class SeisanForm
 
         Next
 
-        ' The last account never meets a change of code, so it is flushed here; kanjo equals
-        ' rank1Kamoku at this point.
+        ' The last account never meets a change of code, so it is flushed here; kamoku equals
+        ' currentKamoku at this point.
         zandaka = drAmount - crAmount
-        AddZandakaDGV(zandaka, kanjo)
+        AddZandakaDGV(zandaka, kamoku)
 
         '資産合計・負債資本合計を計算する
         tsdrSum = 0
         tscrSum = 0
         kariKaku = 0
         kashiKaku = 0
-        tsdrSumAll = 0
-        tscrSumAll = 0
+        bdrSum = 0
+        bcrSum = 0
 
         ' Empty cells and the grid's new-row placeholder fail TryParse and are skipped. Sums are
         ' Integer, so a total past Integer.MaxValue raises OverflowException.
         josuu = Dgv.Rows.Count
-        For start As Integer = 0 To (josuu - 1)
+        For row As Integer = 0 To (josuu - 1)
 
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(2).Value), ryoho) Then
-                tsdrSum = tsdrSum + ryoho
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(2).Value), cellValue) Then
+                tsdrSum = tsdrSum + cellValue
             End If
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(3).Value), ryoho) Then
-                tscrSum = tscrSum + ryoho
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(3).Value), cellValue) Then
+                tscrSum = tscrSum + cellValue
             End If
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(4).Value), ryoho) Then
-                kariKaku = kariKaku + ryoho
-            End If
-
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(5).Value), ryoho) Then
-                kashiKaku = kashiKaku + ryoho
-            End If
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(6).Value), ryoho) Then
-                tsdrSumAll = tsdrSumAll + ryoho
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(4).Value), cellValue) Then
+                kariKaku = kariKaku + cellValue
             End If
 
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(7).Value), ryoho) Then
-                tscrSumAll = tscrSumAll + ryoho
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(5).Value), cellValue) Then
+                kashiKaku = kashiKaku + cellValue
             End If
-        Next start
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(6).Value), cellValue) Then
+                bdrSum = bdrSum + cellValue
+            End If
+
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(7).Value), cellValue) Then
+                bcrSum = bcrSum + cellValue
+            End If
+        Next row
 
         Dgv.Rows.Add("", "", tsdrSum.ToString("C"), tscrSum.ToString("C"), "", "", "", "")
 
         ' Net profit is the balancing figure: income statement debit column and balance sheet
         ' credit column.
         amount = kashiKaku - kariKaku
-        junriekiAmount = tsdrSumAll - tscrSumAll
+        junriekiAmount = bdrSum - bcrSum
         Dgv.Rows.Add("", "純利益", "", "", amount.ToString("C"), "", "", junriekiAmount.ToString("C"))
 
         ' amountNew adds the income statement debit total back to net profit, so it always equals
         ' kashiKaku and both income statement columns show the same total; junriekiNew likewise
-        ' equals tsdrSumAll. Example: debit 300 and credit 500 give net profit 200, and 200 + 300
+        ' equals bdrSum. Example: debit 300 and credit 500 give net profit 200, and 200 + 300
         ' = 500.
         amountNew = amount + kariKaku
-        junriekiNew = junriekiAmount + tscrSumAll
+        junriekiNew = junriekiAmount + bcrSum
 
-        Dgv.Rows.Add("", "", "", "", amountNew.ToString("C"), kashiKaku.ToString("C"), tsdrSumAll.ToString("C"), junriekiNew.ToString("C"))
+        Dgv.Rows.Add("", "", "", "", amountNew.ToString("C"), kashiKaku.ToString("C"), bdrSum.ToString("C"), junriekiNew.ToString("C"))
 
         ' Formatting comes last because currency text no longer parses with Integer.TryParse, and
         ' the totals above need plain numbers. josuu still holds the count from before the summary
         ' rows were added, and those rows are already formatted.
-        For start As Integer = 0 To (josuu - 1)
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(2).Value), ryoho) Then
-                Dgv.Rows(start).Cells(2).Value = ryoho.ToString("C")
+        For row As Integer = 0 To (josuu - 1)
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(2).Value), cellValue) Then
+                Dgv.Rows(row).Cells(2).Value = cellValue.ToString("C")
             End If
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(3).Value), ryoho) Then
-                Dgv.Rows(start).Cells(3).Value = ryoho.ToString("C")
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(3).Value), cellValue) Then
+                Dgv.Rows(row).Cells(3).Value = cellValue.ToString("C")
             End If
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(4).Value), ryoho) Then
-                Dgv.Rows(start).Cells(4).Value = ryoho.ToString("C")
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(4).Value), cellValue) Then
+                Dgv.Rows(row).Cells(4).Value = cellValue.ToString("C")
             End If
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(5).Value), ryoho) Then
-                Dgv.Rows(start).Cells(5).Value = ryoho.ToString("C")
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(5).Value), cellValue) Then
+                Dgv.Rows(row).Cells(5).Value = cellValue.ToString("C")
             End If
 
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(6).Value), ryoho) Then
-                Dgv.Rows(start).Cells(6).Value = ryoho.ToString("C")
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(6).Value), cellValue) Then
+                Dgv.Rows(row).Cells(6).Value = cellValue.ToString("C")
             End If
-            If Integer.TryParse(CStr(Dgv.Rows(start).Cells(7).Value), ryoho) Then
-                Dgv.Rows(start).Cells(7).Value = ryoho.ToString("C")
+            If Integer.TryParse(CStr(Dgv.Rows(row).Cells(7).Value), cellValue) Then
+                Dgv.Rows(row).Cells(7).Value = cellValue.ToString("C")
             End If
-        Next start
+        Next row
 
     End Sub
     ''' <summary>
@@ -253,7 +253,7 @@ Public Class SeisanForm
                 Exit Function
             End If
             foundMinus = strInteger.IndexOf("-")
-            foundDelimita = strInteger.IndexOf("\".ToString)
+            foundDelimita = strInteger.IndexOf("\")
             If foundMinus >= 0 Then
                 If foundMinus < foundDelimita Then
                     forMinus = True
@@ -288,7 +288,7 @@ Public Class SeisanForm
         Dim line As String = ""
         Dim field As String = ""
         Dim josuu As Integer
-        Dim start As Integer
+        Dim row As Integer
 
         '１行ごとにカンマで項目を連結したのち、改行文字を付加
         '1行として書き込む
@@ -315,14 +315,14 @@ Public Class SeisanForm
 
             josuu = Dgv.Rows.Count
             ' The last grid row is the new-row placeholder and is not written.
-            For start = 0 To (josuu - 2)
-                field = CStr(Dgv.Rows(start).Cells(1).Value)
+            For row = 0 To (josuu - 2)
+                field = CStr(Dgv.Rows(row).Cells(1).Value)
                 For i As Integer = 2 To 7
                     ' Only cells containing a backslash become plain numbers; any other text
                     ' becomes an empty field. Column 0, the code, is not exported.
-                    If Dgv.Rows(start).Cells(i).Value.IndexOf("\"c.ToString) >= 0 _
+                    If Dgv.Rows(row).Cells(i).Value.IndexOf("\") >= 0 _
                         Then
-                        If ToInteger(CStr(Dgv.Rows(start).Cells(i).Value), value) Then
+                        If ToInteger(CStr(Dgv.Rows(row).Cells(i).Value), value) Then
                             field = field & "," & value.ToString
                         Else
                             field = field & ","
@@ -337,8 +337,8 @@ Public Class SeisanForm
 
             '閉じる
             sw.Close()
-            ' After the loop start is josuu - 1, the number of rows written.
-            MsgBox(start.ToString & "行分のデータを書き出しました")
+            ' After the loop, row is josuu - 1, the number of rows written.
+            MsgBox(row.ToString & "行分のデータを書き出しました")
 
         End If
 
@@ -470,9 +470,9 @@ Public Class SeisanForm
         strSql = ""
 
         ' One code per tab, indexed by TabControl1.SelectedIndex, so only tabs 0–2 are covered.
-        Dim drCodes As String() = {"1001", "2001", "3001"}
-        Dim crCode As String() = {"1002", "2002", "3002"}
-        Dim kakujiCode() As String = {"1301", "2301", "3301"}
+        Dim sonekiCodes As String() = {"1001", "2001", "3001"}
+        Dim zandakaCodes As String() = {"1002", "2002", "3002"}
+        Dim motoirekinCodes() As String = {"1301", "2301", "3301"}
 
         kimatsuDate = ""
         kessanDate = ""
@@ -503,17 +503,17 @@ Public Class SeisanForm
 
         ' Each insert runs by itself. Leaving on a bad value keeps the entries already posted and
         ' skips setting the closing date; a failed insert is only printed and the run goes on.
-        For start As Integer = 0 To (josuu - 1)
+        For row As Integer = 0 To (josuu - 1)
 
-            If GetKanjo(CStr(Dgv.Rows(start).Cells(0).Value), kanjo) Then
-                ' Kind 4 sits on the debit side, so it is credited against the drCodes account;
-                ' kind 5 is the mirror.
-                If kanjo = 4 Then '収益者の場合
-                    If ToInteger(CStr(Dgv.Rows(start).Cells(2).Value), amount) Then
+            If GetKanjo(CStr(Dgv.Rows(row).Cells(0).Value), kanjo) Then
+                ' Kind 4 sits on the debit side, so it is credited against the sonekiCodes
+                ' account; kind 5 is the mirror.
+                If kanjo = 4 Then '費用科目の場合
+                    If ToInteger(CStr(Dgv.Rows(row).Cells(2).Value), amount) Then
                         strSql = "insert into " & tableShiwake & _
                         "(yyyymmdd, DrCode, DrAmount, CrCode, CrAmount, remarks)" & _
-                        " values('" & kimatsuDate & "', '" & drCodes(Form1.TabControl1.SelectedIndex) & "', '" & amount & _
-                        "', '" & Dgv.Rows(start).Cells(0).Value & "', '" & amount & "', '" & _
+                        " values('" & kimatsuDate & "', '" & sonekiCodes(Form1.TabControl1.SelectedIndex) & "', '" & amount & _
+                        "', '" & Dgv.Rows(row).Cells(0).Value & "', '" & amount & "', '" & _
                         "決算" & "');"
 
                     Else
@@ -523,12 +523,12 @@ Public Class SeisanForm
                     If Not NonQueryCommand(Form1.conFY, strSql) Then
                         Debug.Print("SQL: " & strSql)
                     End If
-                ElseIf kanjo = 5 Then '費用科目の場合
-                    If ToInteger(CStr(Dgv.Rows(start).Cells(3).Value), amount) Then
+                ElseIf kanjo = 5 Then '収益科目の場合
+                    If ToInteger(CStr(Dgv.Rows(row).Cells(3).Value), amount) Then
                         strSql = "insert into " & tableShiwake & _
                         "(yyyymmdd, DrCode, DrAmount, CrCode, CrAmount, remarks)" & _
-                        " values('" & kimatsuDate & "', '" & Dgv.Rows(start).Cells(0).Value & "', '" & amount & _
-                        "', '" & drCodes(Form1.TabControl1.SelectedIndex) & "', '" & amount & "', '" & _
+                        " values('" & kimatsuDate & "', '" & Dgv.Rows(row).Cells(0).Value & "', '" & amount & _
+                        "', '" & sonekiCodes(Form1.TabControl1.SelectedIndex) & "', '" & amount & "', '" & _
                         "決算" & "');"
 
                     Else
@@ -542,10 +542,10 @@ Public Class SeisanForm
                 End If
             Else
                 '勘定科目でない場合（注釈などの行）
-                If Dgv.Rows(start).Cells(1).Value = "純利益" Then
+                If Dgv.Rows(row).Cells(1).Value = "純利益" Then
                     ' If no 純利益 row is met, junRiekiAmount stays 0 and the net profit entry below
                     ' posts 0.
-                    If Not ToInteger(CStr(Dgv.Rows(start).Cells(4).Value), junRiekiAmount) Then
+                    If Not ToInteger(CStr(Dgv.Rows(row).Cells(4).Value), junRiekiAmount) Then
                         MsgBox("精算表の値が異常な(純利益が見当たらない）ため決算処理を中止しました")
                         Exit Sub
                     End If
@@ -556,28 +556,28 @@ Public Class SeisanForm
             End If
         Next
 
-        ' Moves net profit from the drCodes account into kakujiCode before the balance sheet
-        ' accounts are closed against crCode.
+        ' Moves net profit from the sonekiCodes account into motoirekinCodes before the balance
+        ' sheet accounts are closed against zandakaCodes.
         strSql = "insert into " & tableShiwake & _
            "(yyyymmdd, DrCode, DrAmount, CrCode, CrAmount, remarks) values('" & kimatsuDate & "', '" & _
-              drCodes(Form1.TabControl1.SelectedIndex) & "', '" & junRiekiAmount & "', '" & _
-                kakujiCode(Form1.TabControl1.SelectedIndex) & "', '" & junRiekiAmount & _
+              sonekiCodes(Form1.TabControl1.SelectedIndex) & "', '" & junRiekiAmount & "', '" & _
+                motoirekinCodes(Form1.TabControl1.SelectedIndex) & "', '" & junRiekiAmount & _
              "', '決算');"
         If Not NonQueryCommand(Form1.conFY, strSql) Then
             Debug.Print("SQL: " & strSql)
         End If
-        ' Kind 1 sits on the debit side and is credited against crCode; kinds 2 and 3 are debited
-        ' against it.
-        For start As Integer = 0 To (josuu - 1)
+        ' Kind 1 sits on the debit side and is credited against zandakaCodes; kinds 2 and 3 are
+        ' debited against it.
+        For row As Integer = 0 To (josuu - 1)
 
-            If GetKanjo(CStr(Dgv.Rows(start).Cells(0).Value), kanjo) Then
+            If GetKanjo(CStr(Dgv.Rows(row).Cells(0).Value), kanjo) Then
                 Select Case kanjo
                     Case 1 '資産の場合
-                        If ToInteger(CStr(Dgv.Rows(start).Cells(2).Value), amount) Then
+                        If ToInteger(CStr(Dgv.Rows(row).Cells(2).Value), amount) Then
                             strSql = "insert into " & tableShiwake & _
                             "(yyyymmdd, DrCode, DrAmount, CrCode, CrAmount, remarks)" & _
-                            " values('" & kimatsuDate & "', '" & crCode(Form1.TabControl1.SelectedIndex) & "', '" & amount & _
-                            "', '" & Dgv.Rows(start).Cells(0).Value & "', '" & amount & "', '" & _
+                            " values('" & kimatsuDate & "', '" & zandakaCodes(Form1.TabControl1.SelectedIndex) & "', '" & amount & _
+                            "', '" & Dgv.Rows(row).Cells(0).Value & "', '" & amount & "', '" & _
                             "決算" & "');"
 
                         Else
@@ -588,17 +588,17 @@ Public Class SeisanForm
                             Debug.Print("SQL: " & strSql)
                         End If
                     Case 2, 3 '負債・資本の場合
-                        If ToInteger(CStr(Dgv.Rows(start).Cells(3).Value), amount) Then
+                        If ToInteger(CStr(Dgv.Rows(row).Cells(3).Value), amount) Then
                             ' This account's grid balance does not include the net profit entry
                             ' posted above, so net profit is added before closing it. Example: a
                             ' credit balance of 1,000 with net profit of 200 closes as 1,200.
-                            If Dgv.Rows(start).Cells(0).Value = kakujiCode(Form1.TabControl1.SelectedIndex) Then
+                            If Dgv.Rows(row).Cells(0).Value = motoirekinCodes(Form1.TabControl1.SelectedIndex) Then
                                 amount = amount + junRiekiAmount
                             End If
                             strSql = "insert into " & tableShiwake & _
                                 "(yyyymmdd, DrCode, DrAmount, CrCode, CrAmount, remarks)" & _
-                                " values('" & kimatsuDate & "', '" & Dgv.Rows(start).Cells(0).Value & "', '" & amount & _
-                                "', '" & crCode(Form1.TabControl1.SelectedIndex) & "', '" & amount & "', '" & _
+                                " values('" & kimatsuDate & "', '" & Dgv.Rows(row).Cells(0).Value & "', '" & amount & _
+                                "', '" & zandakaCodes(Form1.TabControl1.SelectedIndex) & "', '" & amount & "', '" & _
                                 "決算" & "');"
                         Else
                             MsgBox("精算表の値が異常なため決算処理を中止しました")
