@@ -18,10 +18,9 @@ Public Class FileOutForm
     Private Sub FileOutput(ByVal filename As String)
         Dim tablenum As Integer
         Dim tablename, drcode, crcode, kamoku, ColHed, code As String
-        Dim drKazei, crKazei, syunyu, shisyutsu, counter As Integer
+        Dim drAmount, crAmount, syunyu, shisyutsu, counter As Integer
         Dim TaishakuMark, tekiyo, kamokufilter, sortfield, StrToFile As String
-        Dim StrToExp As String = ""
-        Dim dttmp As New DataTable
+        Dim lastKamoku As String = ""
         Dim drarray() As DataRow
         code = ""
         drcode = ""
@@ -33,7 +32,6 @@ Public Class FileOutForm
         kamokufilter = "*"
         sortfield = ""
         StrToFile = ""
-        dttmp = Form1.ds0.Tables("kanjokamoku")
         If RbGenkin.Checked Then
             tablename = Form1.TableGenkin(Form1.TabControl1.SelectedIndex)
             tablenum = 1
@@ -68,10 +66,10 @@ Public Class FileOutForm
                 MsgBox("テーブル(" & tablename & ")の行数がゼロでしたので処理を中止します")
                 Exit Sub
             End If
-            ' The fill above aborts on an empty table, so row 0 exists here. Seeding StrToExp with
+            ' The fill above aborts on an empty table, so row 0 exists here. Seeding lastKamoku with
             ' the first account stops a second header being written before the first group.
             kamoku = ds.Tables(tablename).Rows(0)("kamoku").ToString
-            StrToExp = kamoku
+            lastKamoku = kamoku
             StrToFile = ",," & Form1.LbNendo.Text & "," & Form1.kaikeikubun(Form1.TabControl1.SelectedIndex) & ",総勘定元帳" & vbCrLf & vbCrLf
             ColHed = "勘定＃, 勘定, 日付, 摘要＃, 摘要,  仕丁, 借方金額, 貸方金額, 貸借, 残高"
         End If
@@ -127,26 +125,26 @@ Public Class FileOutForm
                     tekiyo = ds.Tables(tablename).Rows(counter).Item("tekiyo").ToString
                     ' On a new account, two blank lines and the header are written again and the
                     ' running balance restarts from zero.
-                    If kamoku <> StrToExp Then
+                    If kamoku <> lastKamoku Then
                         sw.WriteLine(" ")
                         sw.WriteLine(" ")
                         sw.WriteLine(ColHed)
-                        StrToExp = kamoku
+                        lastKamoku = kamoku
                         sum = 0
                     End If
                     If IsDBNull(ds.Tables(tablename).Rows(counter).Item("DrAmount")) Then
-                        drKazei = 0
+                        drAmount = 0
                     Else
-                        drKazei = ds.Tables(tablename).Rows(counter).Item("DrAmount")
+                        drAmount = ds.Tables(tablename).Rows(counter).Item("DrAmount")
                     End If
                     If IsDBNull(ds.Tables(tablename).Rows(counter).Item("CrAmount")) Then
-                        crKazei = 0
+                        crAmount = 0
                     Else
-                        crKazei = ds.Tables(tablename).Rows(counter).Item("CrAmount")
+                        crAmount = ds.Tables(tablename).Rows(counter).Item("CrAmount")
                     End If
                     ' The balance is debits minus credits. For example, Dr 1000 then Cr 300 gives
                     ' 700 (借), and a further Cr 1000 gives -300, written as 貸 300.
-                    sum = sum + drKazei - crKazei
+                    sum = sum + drAmount - crAmount
                     ' A zero balance is marked as debit (借).
                     If sum >= 0 Then
                         TaishakuMark = "借"
