@@ -134,10 +134,10 @@ Public Class FileInportForm
 
         ' 既存のデータがある場合に画面で確認する
         If Form1.ds0.Tables("kanjokamoku").Rows.Count > 0 Then
-            Dim aaa = MsgBox("既存の勘定科目定義を消去して更新します。宜しいですか？", MsgBoxStyle.OkCancel)
+            Dim answer = MsgBox("既存の勘定科目定義を消去して更新します。宜しいですか？", MsgBoxStyle.OkCancel)
             ' MsgBox returns MsgBoxResult. It still matches DialogResult.Cancel because both enums
             ' give Cancel the value 2.
-            If aaa = DialogResult.Cancel Then
+            If answer = DialogResult.Cancel Then
                 ' キャンセルを選んだときは処理を中止する
                 Exit Sub
             End If
@@ -216,7 +216,7 @@ Public Class FileInportForm
         ' SQL文を作成する
         Dim SQL As String = ""
 
-        Dim aaa As DataRow()
+        Dim drArray As DataRow()
 
         Dim i As Integer
         Dim errcount As Integer = 0
@@ -308,8 +308,8 @@ Public Class FileInportForm
                     Exit For
                 End If
                 ' 勘定科目が定義されている勘定科目コードであること
-                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
-                If aaa Is Nothing OrElse aaa.Length = 0 Then
+                drArray = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
+                If drArray Is Nothing OrElse drArray.Length = 0 Then
                     MsgBox("未定義の勘定科目コードが含まれています")
                     linecount = 0
                     Exit For
@@ -332,8 +332,8 @@ Public Class FileInportForm
 
         ' 既存のデータがある場合に画面で確認する
         If FillTable(ds, tableName, Form1.conFY) Then
-            Dim bbb = MsgBox("既存の現金出納帳を消去して更新します。宜しいですか？", MsgBoxStyle.OkCancel)
-            If bbb = DialogResult.OK Then
+            Dim answer = MsgBox("既存の現金出納帳を消去して更新します。宜しいですか？", MsgBoxStyle.OkCancel)
+            If answer = DialogResult.OK Then
 
                 ' テーブル内容のクリア（クリアしないと重複エラー）
 
@@ -423,7 +423,7 @@ Public Class FileInportForm
         ' SQL文を作成する
         Dim SQL As String = ""
 
-        Dim aaa As DataRow()
+        Dim drArray As DataRow()
 
         Dim i As Integer
         Dim errcount As Integer = 0
@@ -513,8 +513,8 @@ Public Class FileInportForm
                     Exit For
                 End If
                 ' 勘定科目が定義されている勘定科目コードであること
-                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
-                If aaa Is Nothing OrElse aaa.Length = 0 Then
+                drArray = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
+                If drArray Is Nothing OrElse drArray.Length = 0 Then
                     MsgBox("未定義の勘定科目コードが含まれています")
                     linecount = 0
                     Exit For
@@ -536,8 +536,8 @@ Public Class FileInportForm
                     Exit For
                 End If
                 ' 勘定科目が定義されている勘定科目コードであること
-                aaa = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
-                If aaa Is Nothing OrElse aaa.Length = 0 Then
+                drArray = Form1.ds0.Tables("kanjokamoku").Select("code = '" & col.Replace("'", "''") & "'")
+                If drArray Is Nothing OrElse drArray.Length = 0 Then
                     MsgBox("未定義の勘定科目コードが含まれています")
                     linecount = 0
                     Exit For
@@ -560,8 +560,8 @@ Public Class FileInportForm
 
         ' 既存のデータがある場合に画面で確認する
         If FillTable(ds, tableName, Form1.conFY) Then
-            Dim bbb = MsgBox("既存の仕訳帳を消去して更新します。宜しいですか？", MsgBoxStyle.OkCancel)
-            If bbb = DialogResult.OK Then
+            Dim answer = MsgBox("既存の仕訳帳を消去して更新します。宜しいですか？", MsgBoxStyle.OkCancel)
+            If answer = DialogResult.OK Then
 
                 ' テーブル内容のクリア（クリアしないと重複エラー）
 
