@@ -13,16 +13,16 @@ Public Class ShiwakeEditForm
         Dim captionArr() As String = New String() {"仕丁", "日付", "借方#", "借方金額", _
             "貸方#", "貸方金額", "摘要"}
 
-        Dim kessankpDate As String = ""
-        If Not SeisanForm.GetKessanDate(Form1.nendo, kessankpDate) Then
+        Dim kessanDate As String = ""
+        If Not SeisanForm.GetKessanDate(Form1.nendo, kessanDate) Then
             MsgBox("決算日の取得に失敗しました")
             Exit Sub
         End If
         ' Any value other than the literal "NULL" counts as a closing date, so the books are
         ' treated as closed.
-        If kessankpDate <> "NULL" Then
+        If kessanDate <> "NULL" Then
 
-            MsgBox("既に決算処理により帳簿類が締め切られています　" & kessankpDate & vbCrLf & _
+            MsgBox("既に決算処理により帳簿類が締め切られています　" & kessanDate & vbCrLf & _
             "削除ボタンや編集ボタンは使用できません")
             BtnDelete.Enabled = False
             BtnEdit.Enabled = False
